@@ -1,0 +1,52 @@
+Partial Class frmCheckWorksheet
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents gboFormatInvoice As GroupBox
+    Friend WithEvents rdbXrechnung As RadioButton
+    Friend WithEvents rdbZugferd As RadioButton
+    Friend WithEvents gboDocumerntType As GroupBox
+    Friend WithEvents rdbCreditorNote As RadioButton
+    Friend WithEvents rdbInvoice As RadioButton
+    Friend WithEvents gboMandant As GroupBox
+    Friend WithEvents cboClient As ComboBox
+    Friend WithEvents gboBank As GroupBox
+    Friend WithEvents cboBankAccounts As ComboBox
+    Friend WithEvents gboPaymentType As GroupBox
+    Friend WithEvents rdbPaymentDirectDebit As RadioButton
+    Friend WithEvents rdbPaymentTransfer As RadioButton
+    Friend WithEvents btnCancel As Button
+    Friend WithEvents tbcInvoice As TabControl
+    Friend WithEvents tpRecipient As TabPage
+    Friend WithEvents tpInvoiceHeader As TabPage
+    Friend WithEvents tboRecipientIDAddress As TextBox
+    Friend WithEvents btnRangeRecipientID As Button
+    Friend WithEvents tboRecipientID As TextBox
+    Friend WithEvents lblRecipientID As Label
+    Friend WithEvents tboRecipientIbanAddress As TextBox
+    Friend WithEvents btnRangeRecipientIban As Button
+    Friend WithEvents tboRecipientIban As TextBox
+    Friend WithEvents lblRecipientIban As Label
+    Friend WithEvents tboRecipientReferenceAddress As TextBox
+    Friend WithEvents btnRangeRecipientReference As Button
+    Friend WithEvents tboRecipientReference As TextBox
+    Friend WithEvents lblRecipientReference As Label
+    Friend WithEvents tboRecipientVatIDAddress As TextBox
+    Friend WithEvents btnRangeRecipientVatID As Button
+    Friend WithEvents tboRecipientVatID As TextBox
+    Friend WithEvents lblRecipientVatID As Label
+    Friend WithEvents tboRecipientCityAddress As TextBox
+    Friend WithEvents btnRangeRecipientCity As Button
+    Friend WithEvents tboRecipientCity As TextBox
+    Friend WithEvents lblRecipientCity As Label
+    Friend WithEvents tboRecipientPostalCodeAddress As TextBox
+    Friend WithEvents btnRangeRecipientPostalCode As Button
+    Friend WithEvents tboRecipientPostalCode As TextBox
+    Friend WithEvents lblRecipientPostalCode As Label
+    Friend WithEvents tboRecipientStreetAddress As TextBox
+    Friend WithEvents btnRangeRecipientStreet As Button
+    Friend WithEvents tboRecipientStreet As TextBox
+    Friend WithEvents lblRecipientStreet As Label
+    Friend WithEvents tboRecipientNameAddress As TextBox
+    Friend WithEvents btnRangeFirstCellRecipient As Button
+    Friend WithEvents tboRecipientCountryID As TextBox
+End Class

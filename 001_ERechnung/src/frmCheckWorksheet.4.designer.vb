@@ -1,0 +1,55 @@
+Partial Class frmCheckWorksheet
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnRangeInvoiceOriginalInvoiceDate As Button
+    Friend WithEvents tboInvoiceOriginalInvoiceDate As TextBox
+    Friend WithEvents lblInvoiceOriginalInvoiceDate As Label
+    Friend WithEvents tboInvoiceOriginalInvoiceNumberAddress As TextBox
+    Friend WithEvents btnRangeInvoiceOriginalInvoiceNumber As Button
+    Friend WithEvents tboInvoiceOriginalInvoiceNumber As TextBox
+    Friend WithEvents lblInvoiceOriginalInvoiceNumber As Label
+    Friend WithEvents tboSupplierIDAddress As TextBox
+    Friend WithEvents btnRangeSupplierID As Button
+    Friend WithEvents tboSupplierID As TextBox
+    Friend WithEvents lblSupplierID As Label
+    Friend WithEvents tboBuyerReference As TextBox
+    Friend WithEvents lblBuyerReference As Label
+    Friend WithEvents tboRecipientEmailAddress As TextBox
+    Friend WithEvents lblRecipientEmailAddress As Label
+    Friend WithEvents gboWorksheetName As GroupBox
+    Friend WithEvents tboWorksheetName As TextBox
+    Friend WithEvents gboTaxPercentages As GroupBox
+    Friend WithEvents lblCountTaxPercentages As Label
+    Friend WithEvents tboTaxPercent3 As TextBox
+    Friend WithEvents lblTaxPercent3 As Label
+    Friend WithEvents tboTaxPercent2 As TextBox
+    Friend WithEvents lblTaxPercent2 As Label
+    Friend WithEvents tboTaxPercent1 As TextBox
+    Friend WithEvents lblTaxPercent1 As Label
+    Friend WithEvents nudCountTaxPercentages As NumericUpDown
+    Friend WithEvents gboTotalWorksheetValues As GroupBox
+    Friend WithEvents lblInvoiceHeaderAddress2 As Label
+    Friend WithEvents lblInvoiceHeaderValue2 As Label
+    Friend WithEvents tboInvoiceTotalValueAddress As TextBox
+    Friend WithEvents btnRangeInvoiceTotalValue As Button
+    Friend WithEvents tboInvoiceTotalValue As TextBox
+    Friend WithEvents InvoiceTotalValue As Label
+    Friend WithEvents tboInvoiceTaxValueAddress As TextBox
+    Friend WithEvents btnRangeInvoiceVatValue As Button
+    Friend WithEvents tboInvoiceTaxValue As TextBox
+    Friend WithEvents InvoiceTaxValue As Label
+    Friend WithEvents tboInvoiceNetValueAddress As TextBox
+    Friend WithEvents btnRangeInvoiceNetValue As Button
+    Friend WithEvents tboInvoiceNetValue As TextBox
+    Friend WithEvents lblInvoiceNetValue As Label
+    Friend WithEvents gboDifferences As GroupBox
+    Friend WithEvents tboDifferenceTotalValue As TextBox
+    Friend WithEvents lblDifferenceTotalValue As Label
+    Friend WithEvents tboDifferenceTaxValue As TextBox
+    Friend WithEvents lblDifferenceTaxValue As Label
+    Friend WithEvents tboDifferenceNetValue As TextBox
+    Friend WithEvents lblDifferenceNetValue As Label
+    Friend WithEvents gboCalculatedValuesInvoicePositions As GroupBox
+    Friend WithEvents tboValue9 As TextBox
+    Friend WithEvents lblValue9 As Label
+End Class

@@ -1,0 +1,55 @@
+Partial Class frmCheckWorksheet
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lblDeliverToCountryID As Label
+    Friend WithEvents tboDeliverToName As TextBox
+    Friend WithEvents lblDeliverToName As Label
+    Friend WithEvents tboDeliverToAddressSupplementAddress As TextBox
+    Friend WithEvents btnRangeDeliverToAddressSupplement As Button
+    Friend WithEvents tboDeliverToAddressSupplement As TextBox
+    Friend WithEvents lblDeliverToAddressSupplement As Label
+    Friend WithEvents tboInvoiceRemarkAddress As TextBox
+    Friend WithEvents btnRangeInvoiceRemark As Button
+    Friend WithEvents tboInvoiceRemark As TextBox
+    Friend WithEvents lblInvoiceRemark As Label
+    Friend WithEvents nudDiscountPercent As NumericUpDown
+    Friend WithEvents lblDiscountPercent As Label
+    Friend WithEvents nudDiscountValue As NumericUpDown
+    Friend WithEvents lblDiscountValue As Label
+    Friend WithEvents nudListPrice As NumericUpDown
+    Friend WithEvents lblListPrice As Label
+    Friend WithEvents tpSurchargeDiscount As TabPage
+    Friend WithEvents gboSurcharge1 As GroupBox
+    Friend WithEvents lblSurcharge1TaxNumber As Label
+    Friend WithEvents tboSurcharge1AmountAddress As TextBox
+    Friend WithEvents btnRangeSurcharge1Amount As Button
+    Friend WithEvents tboSurcharge1Amount As TextBox
+    Friend WithEvents lblSurcharge1Amount As Label
+    Friend WithEvents tboSurcharge1BasisAmountAddress As TextBox
+    Friend WithEvents btnRangeSurcharge1BasisAmount As Button
+    Friend WithEvents tboSurcharge1BasisAmount As TextBox
+    Friend WithEvents lblSurcharge1BasisAmount As Label
+    Friend WithEvents lblSurcharge1Address As Label
+    Friend WithEvents lblSurcharge1Value As Label
+    Friend WithEvents tboSurcharge1DescriptionAddress As TextBox
+    Friend WithEvents btnRangeSurcharge1Description As Button
+    Friend WithEvents tboSurcharge1Description As TextBox
+    Friend WithEvents lblSurcharge1Description As Label
+    Friend WithEvents gboDiscount2 As GroupBox
+    Friend WithEvents cboDiscount2TaxNumber As ComboBox
+    Friend WithEvents lblDiscount2TaxNumber As Label
+    Friend WithEvents tboDiscount2AmountAddress As TextBox
+    Friend WithEvents btnRangeDiscount2Amount As Button
+    Friend WithEvents tboDiscount2Amount As TextBox
+    Friend WithEvents lblDiscount2Amount As Label
+    Friend WithEvents tboDiscount2BasisAmountAddress As TextBox
+    Friend WithEvents btnRangeDiscount2BasisAmount As Button
+    Friend WithEvents tboDiscount2BasisAmount As TextBox
+    Friend WithEvents lblDiscount2BasisAmount As Label
+    Friend WithEvents lblDiscount2Address As Label
+    Friend WithEvents lblDiscount2Value As Label
+    Friend WithEvents tboDiscount2DescriptionAddress As TextBox
+    Friend WithEvents btnRangeDiscount2Description As Button
+    Friend WithEvents tboDiscount2Description As TextBox
+    Friend WithEvents lblDiscount2Description As Label
+End Class
