@@ -7,7 +7,7 @@ Public Class CheckDate
     Const _cPwd As String = "CHECK_DATE_PASSWORD_PLACEHOLDER"
     Private _EncryptedDate As String
 
-    Property ce As DateTime
+    Property BaseDate As DateTime
         Set(value As DateTime)
             _CheckDate = value
         End Set
@@ -26,7 +26,7 @@ Public Class CheckDate
     End Property
 
     ''' <summary>
-    ''' Encrypts the date held in ce, as its short date string, and returns Base64.
+    ''' Encrypts the date held in BaseDate, as its short date string, and returns Base64.
     ''' DecryptNextCheckDate reads this value back from EncryptedDate.
     ''' </summary>
     Public Function GenerateNextCheckDate() As String

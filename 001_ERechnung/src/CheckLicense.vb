@@ -164,7 +164,7 @@ Public Class CheckLicense
                 Throw New Exception(ex.Message)
             Finally
                 If Not success Then
-                    _LicenseState = Enums.enLicenseState.Invalid
+                    _LicenseState = Enums.enLicenseState.NotValid
                     _LicenseError = msgerror
                 End If
 

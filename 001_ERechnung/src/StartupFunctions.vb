@@ -26,7 +26,7 @@ Public Class StartupFunctions
         Dim Lic As New CheckLicense
         Try
             With Lic
-                Await .p()
+                Await .PerformLicenseCheck()
                 pLicenseState = .LicenseState
                 pLicenseeName = .Licensee
                 pLicenseeCity = .City

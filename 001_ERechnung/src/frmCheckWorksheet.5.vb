@@ -321,7 +321,7 @@ Partial Public Class frmCheckWorksheet
     Private Function GetRangeValue(RangeProperty As String) As String
         Dim RangeValue As String = String.Empty
         Dim Result As IEnumerable(Of RangeValueModel)
-        Result = From rv As RangeValueModel In _RangeValues Where rv.RangeName = RangeProperty
+        Result = From rv As RangeValueModel In _RangeValues Where rv.RangeProperty = RangeProperty
         RangeValue = Result.Select(Function(rv) rv.RangeValue).FirstOrDefault
         Return RangeValue
     End Function
@@ -333,7 +333,7 @@ Partial Public Class frmCheckWorksheet
     Private Function GetRangeAddress(RangeProperty As String) As String
         Dim RangeAddress As String = String.Empty
         Dim Result As IEnumerable(Of RangeValueModel)
-        Result = From rv As RangeValueModel In _RangeValues Where rv.RangeName = RangeProperty
+        Result = From rv As RangeValueModel In _RangeValues Where rv.RangeProperty = RangeProperty
         RangeAddress = Result.Select(Function(rv) rv.RangeAddress).FirstOrDefault
         Return RangeAddress
     End Function

@@ -44,7 +44,7 @@ Public Class frmClients
     ''' </summary>
     Private Sub frmMandant_KeyPress(sender As Object, e As KeyPressEventArgs) Handles MyBase.KeyPress
         ' Zurücksetzen der Datenbank auf Version 3
-        If e.KeyChar = ControlChars.CtrlU Then
+        If e.KeyChar = ChrW(21) Then
             If UpdateDatabaseV2() AndAlso UpdateDatabaseV3() Then
                 WriteRegistryKeyDatabaseVersion(_cDatabaseVersion3)
             End If

@@ -1,0 +1,16 @@
+#!/usr/bin/env bash
+# Builds every project and runs all tests under Mono; ends with the line "N passed, N failed".
+# Forms are shown, so DISPLAY must name an X server (Xvfb in CI).
+set -o pipefail
+cd "$(dirname "$0")/.."
+export MONO_IOMAP=all
+dotnet build E_Rechnung.slnx -nologo -v q || { echo "0 passed, 1 failed"; exit 1; }
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+LANG=de_DE.UTF-8 mono "$runner" tests/ERechnung.Tests/bin/Debug/net48/ERechnung.Tests.dll -parallel none -noshadow "$@" | tee /tmp/erechnung-tests.log
+status=$?
+total=$(grep -oP 'Total: \K\d+' /tmp/erechnung-tests.log | tail -1)
+failed=$(( $(grep -oP 'Failed: \K\d+' /tmp/erechnung-tests.log | tail -1) + $(grep -oP 'Errors: \K\d+' /tmp/erechnung-tests.log | tail -1) ))
+skipped=$(grep -oP 'Skipped: \K\d+' /tmp/erechnung-tests.log | tail -1)
+[ -n "$total" ] || { echo "0 passed, 1 failed"; exit 1; }
+echo "$(( total - failed - skipped )) passed, $failed failed"
+exit $status
