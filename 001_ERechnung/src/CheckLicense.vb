@@ -178,7 +178,7 @@ Public Class CheckLicense
         If Not _LicenseFileSid Is Nothing Then
             Try
                 Dim File As New LicenseFileSid
-                Dim serializer As New Xml.Serialization.XmlSerializer(File.GetType)
+                Dim serializer As New System.Xml.Serialization.XmlSerializer(File.GetType)
                 Dim reader As New StreamReader(_LicenseFileSid)
                 File = Nothing
                 File = serializer.Deserialize(reader)

@@ -152,7 +152,7 @@ Public Class Functions
     End Function
 
     Public Shared Function GetLocationOfAssembly() As String
-        Return Assembly.GetExecutingAssembly().CodeBase.Replace("file:///", Nothing)
+        Return New Uri(Assembly.GetExecutingAssembly().CodeBase).LocalPath
     End Function
 
     Public Shared Function GetVersionOfAssembly() As String

@@ -142,7 +142,7 @@ Public Class InvoiceWorksheet
                     Case "bestellnummer"
                         _rangeValueModel = New RangeValueModel With {
                             .RangeType = enRangeType.InvoiceHeader,
-                            .RangeProperty = "Bestellummer",
+                            .RangeProperty = "Bestellnummer",
                             .RangeAddress = _range.Address(),
                             .RangeValue = _range.Text
                         }

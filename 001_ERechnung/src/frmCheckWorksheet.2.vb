@@ -1,4 +1,4 @@
-Imports E_Rechnung.Constants
+Imports E_Rechnung.Enums
 Imports E_Rechnung.Functions
 Imports System.Windows.Forms
 
@@ -16,7 +16,7 @@ Partial Public Class frmCheckWorksheet
     ''' Defaults are set first, then stored control values and named-range values are read, and only
     ''' after that are the controls filled and the overview worksheet checked.
     ''' </summary>
-    Private Sub frmCreateWorksheet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmCreateWorksheet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         _StillInitializing = False
         _ApplicationName = GetApplicationName()

@@ -244,6 +244,7 @@ Partial Public Class frmCheckWorksheet
             .ActiveSheetName = _ActiveSheetName,
             .ErrorMessages = ErrorMessages
          }
+         WriteErrorMessagesToWorksheet(ConvertErrorsTo2DArray(ErrorMessages))
          objMessagesDialog.ShowDialog()
       End If
    End Sub

@@ -507,4 +507,33 @@ Partial Public Class frmCheckWorksheet
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Stacks the category/property/value blocks in the order given into one Count x 3 grid and keeps
+    ''' it in _ValuesControlWorksheet for the control worksheet. Blocks that are Nothing (no positions,
+    ''' no surcharges/discounts) are left out.
+    ''' </summary>
+    Private Sub PrepareValuesControlWorksheet(DocValues As Object, ClientValues As Object, RecipientValues As Object, DeliveryValues As Object, InvoiceValues As Object, PositionValues As Object, AcValues As Object)
+        Dim blocks() As Object = {DocValues, ClientValues, RecipientValues, DeliveryValues, InvoiceValues, PositionValues, AcValues}
+        Dim countRows As Integer
+        For Each block As Object In blocks
+            If (block IsNot Nothing) Then
+                countRows += block.GetLength(0)
+            End If
+        Next
+
+        Dim values(countRows - 1, 2) As Object
+        Dim rowIndex As Integer
+        For Each block As Object In blocks
+            If (block IsNot Nothing) Then
+                For i As Integer = 0 To block.GetLength(0) - 1
+                    For j As Integer = 0 To 2
+                        values(rowIndex, j) = block(i, j)
+                    Next
+                    rowIndex += 1
+                Next
+            End If
+        Next
+        Me._ValuesControlWorksheet = values
+    End Sub
+
 End Class

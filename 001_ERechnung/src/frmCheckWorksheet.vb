@@ -76,9 +76,10 @@ Partial Public Class frmCheckWorksheet
     Private Const _cCountryIdGermany As String = "DE"
 
     ''' <summary>
-    ''' A Boolean field starts as False, so this flag is off until something sets it.
+    ''' Set until the form's Load clears it, so change events raised while the designer code runs do
+    ''' nothing.
     ''' </summary>
-    Private _StillInitializing As Boolean
+    Private _StillInitializing As Boolean = True
     Private _ApplicationName As String
     Private _RangeValues As List(Of RangeValueModel)
     ''' <summary>
