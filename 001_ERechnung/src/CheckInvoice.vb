@@ -206,8 +206,8 @@ Public Class CheckInvoice
     End Sub
 
     ''' <summary>
-    ''' Surcharges add to the net value of their tax rate and discounts take from it. Amounts that
-    ''' don't parse reach here as 0, a rate that isn't chosen as Nothing.
+    ''' Surcharges add to the net value of their tax rate and discounts, entered negative, take from
+    ''' it. Amounts that don't parse reach here as 0, a rate that isn't chosen as Nothing.
     ''' </summary>
     Public Sub CheckAllowanceChargeData()
         For Each allowanceCharge As ZugferdAllowanceChargeModel In AllowanceChargeData
@@ -217,15 +217,19 @@ Public Class CheckInvoice
                 ' Named like the sheet's ranges, e.g. Zuschlag1_Betrag.
                 Dim rangePrefix As String = $"{kind}{(.Index)}_"
                 CheckMandatory(.Reason, _cTabPageSurchargeDiscount, $"{label}: Die Bezeichnung fehlt.", rangePrefix & "Bezeichnung")
-                If .Amount <= 0 Then
+                ' A discount is entered as a negative amount: the e-invoice adds every amount to the
+                ' tax basis of its rate and writes it without its sign.
+                If .IsSurcharge AndAlso .Amount <= 0 Then
                     AddError(_cTabPageSurchargeDiscount, $"{label}: Der Betrag fehlt oder ist nicht größer als 0.", rangePrefix & "Betrag")
+                ElseIf Not .IsSurcharge AndAlso .Amount >= 0 Then
+                    AddError(_cTabPageSurchargeDiscount, $"{label}: Der Betrag fehlt oder ist nicht kleiner als 0.", rangePrefix & "Betrag")
                 End If
                 Dim taxPercent As Decimal? = .TaxPercent
                 Dim taxValue As TaxValueModel = TaxValues.FirstOrDefault(Function(t) taxPercent.HasValue AndAlso t.TaxPercentage = taxPercent.Value)
                 If taxValue Is Nothing Then
                     AddError(_cTabPageSurchargeDiscount, $"{label}: Es ist keiner der angegebenen Steuersätze gewählt.")
                 Else
-                    taxValue.NetValue += If(.IsSurcharge, .Amount, -.Amount)
+                    taxValue.NetValue += .Amount
                 End If
             End With
         Next

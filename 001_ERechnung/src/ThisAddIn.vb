@@ -30,6 +30,13 @@ Public Class ThisAddIn
         StartupFunctions.CheckLicense()
     End Sub
 
+    ''' <summary>
+    ''' Excel asks the add-in for its ribbon once when it loads the add-in.
+    ''' </summary>
+    Public Function CreateRibbonExtensibilityObject() As Microsoft.Office.Core.IRibbonExtensibility
+        Return New Ribbon()
+    End Function
+
 End Class
 
 ''' <summary>

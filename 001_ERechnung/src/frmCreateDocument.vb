@@ -86,7 +86,7 @@ Public Class frmCreateDocument
         chkOpenPdfFile.Checked = GetBooleanSetting(GetRegKeyOpenPdfFile())
         chkCreateMail.Checked = GetBooleanSetting(GetRegKeyCreateMail())
 
-        tboEmailAddress.Text = RecipientData?.EmailAddress
+        tboEmailAddress.Text = RecipientData.EmailAddress
         If String.IsNullOrEmpty(tboEmailAddress.Text) Then
             tboEmailAddress.Text = GetVBSetting(GetRegKeyEmailAddress())
         End If

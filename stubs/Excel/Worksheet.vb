@@ -56,6 +56,13 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         ''' <summary>
+        ''' Makes this sheet the active sheet of its workbook.
+        ''' </summary>
+        Public Sub Activate()
+            _Workbook.Activate(Me)
+        End Sub
+
+        ''' <summary>
         ''' The sheet name as a reference writes it: quoted when it holds anything but letters,
         ''' digits, "_" and ".".
         ''' </summary>

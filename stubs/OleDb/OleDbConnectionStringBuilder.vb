@@ -5,29 +5,17 @@ Namespace Global.System.Data.OleDb
     Public NotInheritable Class OleDbConnectionStringBuilder
         Inherits Common.DbConnectionStringBuilder
 
-        Public Property Provider As String
-            Get
-                Return GetValue("Provider")
-            End Get
+        Public WriteOnly Property Provider As String
             Set(value As String)
                 Me("Provider") = value
             End Set
         End Property
 
-        Public Property DataSource As String
-            Get
-                Return GetValue("Data Source")
-            End Get
+        Public WriteOnly Property DataSource As String
             Set(value As String)
                 Me("Data Source") = value
             End Set
         End Property
-
-        Private Function GetValue(Keyword As String) As String
-            Dim Value As Object = Nothing
-            TryGetValue(Keyword, Value)
-            Return CStr(Value)
-        End Function
     End Class
 
 End Namespace

@@ -222,7 +222,7 @@ Public Class CheckWorksheetTests
 
     <Fact>
     Public Sub DiscountsLowerTheNetValueOfTheirRate()
-        Dim checker = Check(Sub(c) c.AllowanceChargeData.Add(New ZugferdAllowanceChargeModel With {.Index = 1, .Reason = "Treuerabatt", .Amount = 9D, .TaxPercent = 0.07D}))
+        Dim checker = Check(Sub(c) c.AllowanceChargeData.Add(New ZugferdAllowanceChargeModel With {.Index = 1, .Reason = "Treuerabatt", .Amount = -9D, .TaxPercent = 0.07D}))
 
         Assert.Equal({1200D, 40D}, checker.TaxValues.Select(Function(t) t.NetValue))
         Assert.Equal("G16: Die Summe der Positionen mit Zu- und Abschlägen (1.240,00 €) stimmt nicht mit dem Nettobetrag (1.249,00 €) überein.", Messages(checker).First)

@@ -2,10 +2,11 @@
 ''' Answers the modal dialogs that a test opens (ShowDialog, MessageBox, FolderBrowserDialog; under
 ''' Mono all of them are forms), one step after the other. A step waits until the newest visible
 ''' form has what it needs, a button with the given text or name, a control with the given name,
-''' and then acts on it. Create the driver on the thread that shows the first dialog, before showing
-''' it: its timer ticks in that thread's modal message loops. A step that finds nothing for
-''' 30 seconds ends the run: the steps left are dropped and every open dialog is closed, so the
-''' test fails on Done instead of hanging.
+''' and then acts on it. Create the driver on the thread that shows the first dialog, before
+''' showing it: its timer ticks in that thread's modal message loops. (xunit with -parallel none
+''' runs every test on the runner's main thread, so all forms share that one thread.) A step that
+''' finds nothing for 30 seconds ends the run: the steps left are dropped and every open dialog is
+''' closed, so the test fails on Done instead of hanging.
 ''' </summary>
 ''' <example>
 ''' Using Driver As New DialogDriver
@@ -53,14 +54,19 @@ Public NotInheritable Class DialogDriver
     End Function
 
     ''' <summary>
-    ''' Selects the first item of the list with this name whose shown text contains Text.
+    ''' Selects the first item of the list with this name whose shown text contains Text, once the
+    ''' list has one.
     ''' </summary>
     Public Function Choose(Name As String, Text As String) As DialogDriver
-        Return AddStep(Function(Control) Control.Name = Name AndAlso TypeOf Control Is ListBox,
-                       Sub(Control)
-                           Dim List = CType(Control, ListBox)
-                           List.SelectedIndex = Enumerable.Range(0, List.Items.Count).First(Function(Index) List.GetItemText(List.Items(Index)).Contains(Text))
-                       End Sub)
+        Return AddStep(Function(Control) Control.Name = Name AndAlso TypeOf Control Is ListBox AndAlso IndexOf(Control, Text) >= 0,
+                       Sub(Control) CType(Control, ListBox).SelectedIndex = IndexOf(Control, Text))
+    End Function
+
+    Private Shared Function IndexOf(List As ListBox, Text As String) As Integer
+        For Index = 0 To List.Items.Count - 1
+            If List.GetItemText(List.Items(Index)).Contains(Text) Then Return Index
+        Next
+        Return -1
     End Function
 
     Private Function AddStep(Matches As Func(Of Control, Boolean), Act As Action(Of Control)) As DialogDriver
@@ -84,8 +90,8 @@ Public NotInheritable Class DialogDriver
 
     ''' <summary>
     ''' The step acts through BeginInvoke, so a dialog it opens runs its modal loop outside this
-    ''' tick, and the next ticks can answer that dialog. The next step waits until the act has
-    ''' started, so it doesn't find the form that the act is about to close.
+    ''' tick, and the next ticks can answer that dialog. The next step waits until the act has run
+    ''' or has opened its dialog, so it doesn't find the form that the act closes.
     ''' </summary>
     Private Sub OnTick(sender As Object, e As EventArgs)
         If _Acting Then Return
