@@ -78,9 +78,9 @@ Partial Class frmCreateDocument
         'btnDirectory
         '
         Me.btnDirectory.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.btnDirectory.Location = New System.Drawing.Point(516, 24)
+        Me.btnDirectory.Location = New System.Drawing.Point(516, 22)
         Me.btnDirectory.Name = "btnDirectory"
-        Me.btnDirectory.Size = New System.Drawing.Size(38, 24)
+        Me.btnDirectory.Size = New System.Drawing.Size(38, 27)
         Me.btnDirectory.TabIndex = 2
         Me.btnDirectory.Text = "..."
         Me.btnDirectory.UseVisualStyleBackColor = True
@@ -181,7 +181,7 @@ Partial Class frmCreateDocument
         '
         Me.btnCreate.Location = New System.Drawing.Point(150, 287)
         Me.btnCreate.Name = "btnCreate"
-        Me.btnCreate.Size = New System.Drawing.Size(146, 23)
+        Me.btnCreate.Size = New System.Drawing.Size(150, 27)
         Me.btnCreate.TabIndex = 2
         Me.btnCreate.Text = "&Erstellen"
         Me.btnCreate.UseVisualStyleBackColor = True
@@ -191,7 +191,7 @@ Partial Class frmCreateDocument
         Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btnCancel.Location = New System.Drawing.Point(305, 287)
         Me.btnCancel.Name = "btnCancel"
-        Me.btnCancel.Size = New System.Drawing.Size(146, 23)
+        Me.btnCancel.Size = New System.Drawing.Size(150, 27)
         Me.btnCancel.TabIndex = 3
         Me.btnCancel.Text = "&Abbrechen"
         Me.btnCancel.UseVisualStyleBackColor = True

@@ -117,25 +117,25 @@ Partial Class frmLicense
         '
         Me.btnInstallLicense.Location = New System.Drawing.Point(12, 191)
         Me.btnInstallLicense.Name = "btnInstallLicense"
-        Me.btnInstallLicense.Size = New System.Drawing.Size(146, 23)
+        Me.btnInstallLicense.Size = New System.Drawing.Size(150, 27)
         Me.btnInstallLicense.TabIndex = 8
-        Me.btnInstallLicense.Text = "Lizenzdatei &installieren ..."
+        Me.btnInstallLicense.Text = "Lizenz &installieren ..."
         Me.btnInstallLicense.UseVisualStyleBackColor = True
         '
         'btnRequestLicense
         '
-        Me.btnRequestLicense.Location = New System.Drawing.Point(170, 191)
+        Me.btnRequestLicense.Location = New System.Drawing.Point(168, 191)
         Me.btnRequestLicense.Name = "btnRequestLicense"
-        Me.btnRequestLicense.Size = New System.Drawing.Size(146, 23)
+        Me.btnRequestLicense.Size = New System.Drawing.Size(150, 27)
         Me.btnRequestLicense.TabIndex = 9
         Me.btnRequestLicense.Text = "Lizenz &anfordern ..."
         Me.btnRequestLicense.UseVisualStyleBackColor = True
         '
         'btnClose
         '
-        Me.btnClose.Location = New System.Drawing.Point(328, 191)
+        Me.btnClose.Location = New System.Drawing.Point(324, 191)
         Me.btnClose.Name = "btnClose"
-        Me.btnClose.Size = New System.Drawing.Size(146, 23)
+        Me.btnClose.Size = New System.Drawing.Size(150, 27)
         Me.btnClose.TabIndex = 10
         Me.btnClose.Text = "&Schließen"
         Me.btnClose.UseVisualStyleBackColor = True

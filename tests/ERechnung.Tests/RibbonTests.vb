@@ -8,7 +8,8 @@ Public Class RibbonTests
         E_Rechnung.pLicenseState = E_Rechnung.Enums.enLicenseState.Demo
         E_Rechnung.pShowTeamViewer = False
 
-        Using Window As New ExcelHost.RibbonWindow(New E_Rechnung.Ribbon())
+        Dim AddIn As New E_Rechnung.ThisAddIn(New Microsoft.Office.Interop.Excel.Application)
+        Using Window As New ExcelHost.RibbonWindow(AddIn.CreateRibbonExtensibilityObject())
             Window.Show()
             Dim Buttons = Window.Controls(0).Controls.OfType(Of Button)().ToDictionary(Function(b) b.Name)
 
