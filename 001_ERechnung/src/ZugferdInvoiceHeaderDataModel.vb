@@ -44,7 +44,8 @@ Public Class ZugferdInvoiceHeaderDataModel
 
     Public Property InvoiceOriginalNumber As String
     ''' <summary>
-    ''' Unlike the other dates, this one is a plain string with no Date twin.
+    ''' Unlike the other dates, this one has no Date twin: it holds the date already written as
+    ''' yyyyMMdd (format 102), as the other AsString dates are.
     ''' </summary>
     Public Property InvoiceOriginalDate As String
 

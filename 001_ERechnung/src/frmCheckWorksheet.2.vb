@@ -49,6 +49,14 @@ Partial Public Class frmCheckWorksheet
         Me.Close()
     End Sub
 
+    ''' <summary>
+    ''' Nothing here calls it, but Mono's Windows Forms does when the form is closed and keeps the
+    ''' form open when a field fails; a close goes through whatever the fields hold.
+    ''' </summary>
+    Public Overrides Function ValidateChildren() As Boolean
+        Return True
+    End Function
+
     Private Sub btnRangeFirstCellRecipient_Click(sender As Object, e As EventArgs) Handles btnRangeFirstCellRecipient.Click
         GetCellAdress(tboRecipientNameAddress, "Erste Zelle des Empfängerbereichs auswählen")
 

@@ -226,6 +226,9 @@ Partial Public Class frmCheckWorksheet
             objControlWorksheet.FormatCaptionsBold()
             objControlWorksheet.AutofitColumns()
             objControlWorksheet = Nothing
+            ' A new sheet becomes the active one, and InvoiceWorksheet reads the active sheet, so the
+            ' checked sheet is activated again.
+            Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(_ActiveSheetName).Activate()
          Catch ex As Exception
             ' Any failure while writing the sheet is shown to the user and not passed on.
             MessageBox.Show(ex.Message, _ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -432,7 +435,7 @@ Partial Public Class frmCheckWorksheet
          If (_DocumentType = enDocumentType.CreditorNote) Then
             .InvoiceOriginalNumber = tboInvoiceOriginalInvoiceNumber.Text
             If Date.TryParse(tboInvoiceOriginalInvoiceDate.Text, tmpInvoiceOriginalDate) Then
-               .InvoiceOriginalDate = tmpInvoiceOriginalDate
+               .InvoiceOriginalDate = GetFormattedDateString(tmpInvoiceOriginalDate)
             End If
          End If
       End With

@@ -52,6 +52,10 @@ Namespace Microsoft.Office.Interop.Excel
 
         Friend Sub New(Filename As String)
             _Document = New XLWorkbook(Filename)
+            ' As Excel does on opening, every formula is calculated, also where the file stores no result.
+            For Each cell As IXLCell In _Document.Worksheets.SelectMany(Function(s) s.CellsUsed(Function(c) c.HasFormula))
+                cell.InvalidateFormula()
+            Next
             For Each sheet As IXLWorksheet In _Document.Worksheets
                 _Sheets.Add(New Worksheet(Me, sheet))
             Next

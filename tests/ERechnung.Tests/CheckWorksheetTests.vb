@@ -68,6 +68,45 @@ Public Class CheckWorksheetTests
     End Sub
 
     ''' <summary>
+    ''' The notes sheet that a failed check adds doesn't stand in for the invoice: the same form's
+    ''' next check reads the positions from the checked sheet again.
+    ''' </summary>
+    <Fact>
+    Public Sub ASecondCheckAfterTheNotesAreWrittenReadsTheCheckedSheet()
+        Using form As New frmCheckWorksheet With {.ActiveSheetName = _cSheetName, .IsDemoversion = True}, driver As New DialogDriver
+            form.Show()
+            form.rdbXrechnung.Checked = True
+            driver.Click("btnOK").Click("OK")
+
+            Assert.False(form.CheckInvoiceData(True))
+            form.tboBuyerReference.Text = "04011000-1234512345-06"
+            Assert.True(form.CheckInvoiceData(True))
+            Assert.True(driver.Done)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Abbrechen closes the form whatever its fields hold (Mono validates every field when a form is
+    ''' closed), before a check and after one.
+    ''' </summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub CancelClosesTheForm(AfterACheck As Boolean)
+        Using form As New frmCheckWorksheet With {.ActiveSheetName = _cSheetName, .IsDemoversion = True}, driver As New DialogDriver
+            form.Show()
+            If AfterACheck Then
+                driver.Click("OK")
+                Assert.True(form.CheckInvoiceData(True))
+            End If
+            form.btnCancel.PerformClick()
+
+            Assert.False(form.Visible)
+            Assert.True(driver.Done)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The sample invoice as the form hands it to the checker; Change alters it before the checks run
     ''' in the form's order.
     ''' </summary>

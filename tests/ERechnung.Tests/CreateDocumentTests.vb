@@ -117,6 +117,7 @@ Public Class CreateDocumentTests
         Dim xml As XDocument = EmbeddedFiles(OutputFile(".pdf"))("factur-x.xml")
         Assert.Equal("381", Value(xml, "ExchangedDocument", "TypeCode"))
         Assert.Equal("RE-2024-0700", Value(xml, "InvoiceReferencedDocument", "IssuerAssignedID"))
+        Assert.Equal("20240301", Value(xml, "InvoiceReferencedDocument", "DateTimeString"))
     End Sub
 
     ''' <summary>
