@@ -52,7 +52,8 @@ Namespace Microsoft.Office.Interop.Excel
 
         Friend Sub New(Filename As String)
             _Document = New XLWorkbook(Filename)
-            ' As Excel does on opening, every formula is calculated, also where the file stores no result.
+            ' As Excel does on opening, every formula is calculated, also where the file stores no result:
+            ' here when it is read, so a formula that ClosedXML can't calculate keeps its stored result.
             For Each cell As IXLCell In _Document.Worksheets.SelectMany(Function(s) s.CellsUsed(Function(c) c.HasFormula))
                 cell.InvalidateFormula()
             Next
