@@ -238,7 +238,8 @@ Public Class frmCreateDocument
 
     ''' <summary>
     ''' Writes the values from the check form to the sheet "name_ZugFerd", below the captions. An
-    ''' existing sheet of that name is cleared first, so a second run replaces its values.
+    ''' existing sheet of that name is cleared first, so a second run replaces its values. The
+    ''' checked sheet is the active one again afterwards.
     ''' </summary>
     Private Sub WriteControlWorksheet()
         Dim worksheetName As String = ActiveSheeetName & _cSuffixControlWorksheet
@@ -253,6 +254,7 @@ Public Class frmCreateDocument
             objControlWorksheet.WriteValues(ValuesControlWorksheet, "A2", ValuesControlWorksheet.GetLength(0), ValuesControlWorksheet.GetLength(1))
             objControlWorksheet.FormatCaptionsBold()
             objControlWorksheet.AutofitColumns()
+            Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(ActiveSheeetName).Activate()
         Catch ex As Exception
             MessageBox.Show(ex.Message, _ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

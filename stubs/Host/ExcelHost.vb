@@ -1,8 +1,9 @@
 ' Stands in for Excel's part of loading the add-in, and no more: it opens the workbook named on
-' the command line in the Excel stand-in, starts ThisAddIn, asks the add-in's ribbon for its XML
-' and shows one button per ribbon button. A click calls the button's onAction; label, image,
-' enabled and visible come from the ribbon XML and its callbacks. The workbook is saved when the
-' window closes.
+' the command line in the Excel stand-in, makes the sheet named by the optional second argument
+' the active one (in Excel the user picks it by its tab), starts ThisAddIn, asks the add-in's
+' ribbon for its XML and shows one button per ribbon button. A click calls the button's onAction;
+' label, image, enabled and visible come from the ribbon XML and its callbacks. The workbook is
+' saved when the window closes.
 
 Module ExcelHost
 
@@ -11,6 +12,7 @@ Module ExcelHost
         Application.EnableVisualStyles()
         Dim Excel As New Microsoft.Office.Interop.Excel.Application
         Dim Workbook = Excel.Workbooks.Open(IO.Path.GetFullPath(Arguments(0)))
+        If Arguments.Length > 1 Then Workbook.Worksheets(Arguments(1)).Activate()
         E_Rechnung.Globals.ThisAddIn = New E_Rechnung.ThisAddIn(Excel)
         E_Rechnung.Globals.ThisAddIn.ThisAddIn_Startup()
         Application.Run(New RibbonWindow(E_Rechnung.Globals.ThisAddIn.CreateRibbonExtensibilityObject()))

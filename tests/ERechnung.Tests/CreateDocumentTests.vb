@@ -94,6 +94,21 @@ Public Class CreateDocumentTests
                      {control(1, 1), control(1, 2), control(1, 3), control(2, 1), control(2, 2), control(2, 3)})
     End Sub
 
+    ''' <summary>
+    ''' The control sheet that "Erstellen" adds doesn't stand in for the invoice: "Prüfen" on the
+    ''' same check form reads the checked sheet again and passes.
+    ''' </summary>
+    <Fact>
+    Public Sub ACheckAfterTheControlWorksheetIsWrittenReadsTheCheckedSheet()
+        Using form As New frmCheckWorksheet With {.ActiveSheetName = _cSheetName, .IsDemoversion = True}, driver As New DialogDriver
+            form.Show()
+            driver.Fill("tboDirectory", _Folder).Click("btnCreate").Click("OK").Click("OK")
+            form.btnCreateInvoice.PerformClick()
+            form.btnCheckInvoice.PerformClick()
+            Assert.True(driver.Done)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub XRechnungWithBuyerReferenceIsAnXmlBesideThePlainPdf()
         CreateDocument(Sub(form)
@@ -127,9 +142,7 @@ Public Class CreateDocumentTests
     <Fact>
     Public Sub OverviewRowIsAddedAndUpdatedOnTheSecondRun()
         CreateDocument()
-        ' Back on the invoice sheet, as the user is when starting the next check; the folder used
-        ' last is forgotten, so the sheet's own one must come from its row.
-        _Workbook.Worksheets(_cSheetName).Activate()
+        ' The folder used last is forgotten, so the sheet's own one must come from its row.
         Functions.DeleteVBSetting(Functions.GetRegKeyDirectory())
         CreateDocument(Steps:=Sub(driver) driver.Fill("tboFilename", "Rechnung_{Rechnungsnummer}").Click("btnCreate").Click("OK"))
 
