@@ -5,6 +5,7 @@ Public Class ControlWorksheet
     Private _excWb As Microsoft.Office.Interop.Excel.Workbook
 
     Private Const _cFirstCell As String = "A1"
+    Private Const _cSecondCaptionCell As String = "B1"
     Private Const _cErrorNoWorksheet As String = "Es wurde kein Tabellenblatt übergeben."
     Private Const _cErrorNoWorkbook As String = "Es wurde keine Arbeitsmappe übergeben."
 
@@ -84,10 +85,10 @@ Public Class ControlWorksheet
 
     Public Sub FormatCaptionsBold()
         If _excWsh IsNot Nothing Then
-            If _excWsh.UsedRange.Cells.Count > 1 Then
+            If _excWsh.Range(_cSecondCaptionCell, Reflection.Missing.Value).Value IsNot Nothing Then
                 ' End(xlToRight) stops before the first empty cell, so only the contiguous
-                ' captions are bolded. When only A1 is used, End would run to the last column of
-                ' the row, so only A1 is bolded instead.
+                ' captions are bolded. With a single caption in A1, End would run to the last
+                ' column of the row, so only A1 is bolded instead.
                 _excWsh.Range(_excWsh.Range(_cFirstCell, Reflection.Missing.Value), _excWsh.Range(_cFirstCell, Reflection.Missing.Value).End(Microsoft.Office.Interop.Excel.XlDirection.xlToRight)).Font.Bold = True
             Else
                 _excWsh.Range(_cFirstCell, Reflection.Missing.Value).Font.Bold = True

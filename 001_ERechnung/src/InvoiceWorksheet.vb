@@ -73,20 +73,19 @@ Public Class InvoiceWorksheet
                         }
                     Case "iban"
                         ' Only the IBAN and BIC cases use Value, and they strip the label and
-                        ' colon, so "IBAN: X" becomes "X". These two cases assume the cell holds
-                        ' text.
+                        ' colon, so "IBAN: X" becomes "X". An empty cell gives an empty string.
                         _rangeValueModel = New RangeValueModel With {
                             .RangeType = enRangeType.Recipient,
                             .RangeProperty = "IBAN",
                             .RangeAddress = _range.Address(),
-                            .RangeValue = _range.Value.Replace("IBAN", String.Empty).Replace(":", String.Empty).Trim
+                            .RangeValue = Convert.ToString(_range.Value).Replace("IBAN", String.Empty).Replace(":", String.Empty).Trim
                         }
                     Case "bic"
                         _rangeValueModel = New RangeValueModel With {
                             .RangeType = enRangeType.Recipient,
                             .RangeProperty = "BIC",
                             .RangeAddress = _range.Address(),
-                            .RangeValue = _range.Value.Replace("BIC", String.Empty).Replace(":", String.Empty).Trim
+                            .RangeValue = Convert.ToString(_range.Value).Replace("BIC", String.Empty).Replace(":", String.Empty).Trim
                         }
                     Case "umsatzsteuerid"
                         ' Text is the cell's displayed string, so number and date formatting is
@@ -285,11 +284,11 @@ Public Class InvoiceWorksheet
         If _wsh IsNot Nothing Then
             Try
                 Dim _range As Microsoft.Office.Interop.Excel.Range = _wsh.Range(CellAddress)
-                ' Any failure while building or summing the range leaves the result at 0, and
-                ' nothing is thrown.
+                ' Any failure while building or summing the range gives NaN, which the caller
+                ' does not take for a total, and nothing is thrown.
                 _sum = _app.WorksheetFunction.Sum(_range)
             Catch ex As Exception
-
+                _sum = Double.NaN
             End Try
         Else
             Throw New Exception(_cErrorNoWorksheet)
@@ -319,10 +318,14 @@ Public Class InvoiceWorksheet
         If _wsh IsNot Nothing Then
             Dim _firstCell As Microsoft.Office.Interop.Excel.Range = _wsh.Range(CellAddress)
             ' The block runs from the given cell down to where End(xlDown) stops. Value of a
-            ' multi-cell range is a 1-based two-dimensional array.
-            _addressArray = _wsh.Range(_firstCell, _firstCell.End(Microsoft.Office.Interop.Excel.XlDirection.xlDown)).Value
+            ' multi-cell range is a 1-based two-dimensional array. With an empty cell below the
+            ' given one, End(xlDown) would run on to the next filled cell, so the block is that
+            ' one cell, whose Value is a single value.
+            Dim _lastCell As Microsoft.Office.Interop.Excel.Range = _firstCell.End(Microsoft.Office.Interop.Excel.XlDirection.xlDown)
+            If _firstCell.Item(2, 1).Value Is Nothing Then _lastCell = _firstCell
+            _addressArray = _wsh.Range(_firstCell, _lastCell).Value
             ' The row count is also the index of the last line.
-            _row = _addressArray.getlength(0)
+            _row = If(TypeOf _addressArray Is Array, _addressArray.getlength(0), 1)
             If _row > 1 Then
                 ' Germany is the default, so a block without a country line is treated as German.
                 _recipient.Country = "Deutschland"
@@ -335,8 +338,10 @@ Public Class InvoiceWorksheet
                         _recipient.CountryID = "DE"
                         _recipient.Street = _addressArray(_row - 2, 1)
                     Case "österreich", "austria"
+                        _recipient.Country = "Österreich"
                         _recipient.CountryID = "AT"
                     Case "schweiz", "switzerland"
+                        _recipient.Country = "Schweiz"
                         _recipient.CountryID = "CH"
                     Case Else
                         ' A last line that is not just digits is taken as the postal/city line
@@ -382,7 +387,7 @@ Public Class InvoiceWorksheet
 
             Else
                 ' A one-line block is taken entirely as the name.
-                _recipient.Name = _addressArray(1, 1)
+                _recipient.Name = _firstCell.Value
             End If
         Else
             Throw New Exception(_cErrorNoWorksheet)

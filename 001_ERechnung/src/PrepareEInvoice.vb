@@ -142,9 +142,9 @@ Public Class PrepareEInvoice
                     _ErrorMessage = .ErrorMessage
                 End If
             Else
-                ' The XML path is the PDF path with ".pdf" replaced, e.g. "R123.pdf" becomes
-                ' "R123.xml".
-                Dim xFileName As String = FilenamePdfZugferd.Replace(_cExtensionPdf, _cExtensionXml)
+                ' The XML path is the PDF path with its extension changed, e.g. "R123.pdf" or
+                ' "R123.PDF" becomes "R123.xml".
+                Dim xFileName As String = IO.Path.ChangeExtension(FilenamePdfZugferd, _cExtensionXml)
                 If Not .CreateXInvoice(xFileName) Then
                     _ErrorMessage = .ErrorMessage
                     retVal = False

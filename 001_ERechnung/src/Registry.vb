@@ -126,7 +126,7 @@ Public Class Registry
 
             If SubKey IsNot Nothing Then
 
-                SubKey.DeleteValue(key)
+                SubKey.DeleteValue(key, False)
                 SubKey.Close()
 
             End If
@@ -159,6 +159,8 @@ Public Class Registry
                     subKeySoftware = subKeyUser.CreateSubKey(GetDeveloper)
                 End If
                 SubKey = subKeySoftware.CreateSubKey(GetApplicationName)
+                subKeySoftware.Close()
+                subKeyUser.Close()
             End If
 
             SubKey.SetValue(keyName, keyValue)
@@ -166,20 +168,22 @@ Public Class Registry
 
         Catch ex As System.Security.SecurityException
 
-            Throw New System.Security.SecurityException()
+            Throw
 
         Catch ex As ArgumentException
 
-            Throw New ArgumentException()
+            Throw
         Catch ex As ObjectDisposedException
 
             Throw New ObjectDisposedException(SubKey.ToString)
         Catch ex As UnauthorizedAccessException
 
-            Throw New Exception()
+            Throw
         Catch ex As Exception
 
-            Throw New Exception()
+            Throw
+        Finally
+            SubKey?.Close()
         End Try
 
         Return Result

@@ -79,7 +79,7 @@ Public Class frmBankAccounts
             oClient = oClientRepository.GetClientById(_ClientID)
             Call SetControlValues(oClient)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, _ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
         End Try
     End Sub
 

@@ -576,8 +576,8 @@ Partial Public Class frmCheckWorksheet
 
         If _DocumentFormat = Enums.enDocumentFormat.XRechnung Then
 
-            If tboRecipientVatID.TextLength > 0 Then
-                PropertyModels.Add(New PropertyModel With {.RangeName = "Empfänger", .IsFirstProperty = False, .PropertyName = "Umsatzsteuer-ID", .Value = GetPropertyValue(tboRecipientVatIDAddress.Text, tboRecipientVatID.Text)})
+            If tboBuyerReference.TextLength > 0 Then
+                PropertyModels.Add(New PropertyModel With {.RangeName = "Empfänger", .IsFirstProperty = False, .PropertyName = "Leitweg-ID", .Value = tboBuyerReference.Text})
             End If
 
         End If

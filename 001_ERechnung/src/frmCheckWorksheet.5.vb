@@ -182,10 +182,11 @@ Partial Public Class frmCheckWorksheet
             tboInvoiceRemark.Text = GetRangeValue("Bemerkung")
             tboInvoiceRemarkAddress.Text = GetRangeAddress("Bemerkung")
 
-            tboInvoiceDeliveryStartDate.Text = GetRangeValue("Leistungsbeginn")
-            tboInvoiceDeliveryStartDateAddress.Text = GetRangeAddress("Leistungsbeginn")
-            tboInvoiceDeliveryEndDate.Text = GetRangeValue("Leistungsende")
-            tboInvoiceDeliveryEndDateAddress.Text = GetRangeAddress("Leistungsende")
+            ' Without these ranges the delivery dates keep the invoice date and its address.
+            tboInvoiceDeliveryStartDate.Text = If(GetRangeValue("Leistungsbeginn"), tboInvoiceDeliveryStartDate.Text)
+            tboInvoiceDeliveryStartDateAddress.Text = If(GetRangeAddress("Leistungsbeginn"), tboInvoiceDeliveryStartDateAddress.Text)
+            tboInvoiceDeliveryEndDate.Text = If(GetRangeValue("Leistungsende"), tboInvoiceDeliveryEndDate.Text)
+            tboInvoiceDeliveryEndDateAddress.Text = If(GetRangeAddress("Leistungsende"), tboInvoiceDeliveryEndDateAddress.Text)
 
             tboInvoiceDueDate.Text = GetRangeValue("Fälligkeitsdatum")
             tboInvoiceDueDateAddress.Text = GetRangeAddress("Fälligkeitsdatum")
@@ -342,15 +343,14 @@ Partial Public Class frmCheckWorksheet
     ''' The due date is only computed when the Fälligkeitsdatum range has no value and both the
     ''' payment term and the invoice date are present. Then the day count taken from the term by
     ''' Functions.MaxIntegerInText is added to the invoice date. Parsing and output use the current
-    ''' culture's date format. Without a term or an invoice date the result is empty.
+    ''' culture's date format. Without a term or an invoice date the result is the range's value.
     ''' </summary>
     Private Function GetDueDate(RangeProperty As String, PaymentTerm As String, InvoiceDateAsString As String) As String
-        Dim DueDate As String = String.Empty
+        Dim DueDate As String = GetRangeValue(RangeProperty)
         Dim InvoiceDate As Date
         Dim PaymentDays As Integer
 
         If Not String.IsNullOrEmpty(PaymentTerm) AndAlso Not String.IsNullOrEmpty(InvoiceDateAsString) Then
-            DueDate = GetRangeValue("Fälligkeitsdatum")
             If String.IsNullOrEmpty(DueDate) And Date.TryParse(InvoiceDateAsString, InvoiceDate) Then
                 PaymentDays = Functions.MaxIntegerInText(PaymentTerm)
                 If InvoiceDate > Date.MinValue Then

@@ -45,7 +45,7 @@ Partial Public Class frmCheckWorksheet
                 End If
 
                 currentColumnIndex = GetIndexOfValueInArray(headerRowRange, "Belegart")
-                If rowEInvoiceData(1, currentColumnIndex) IsNot Nothing Then
+                If currentColumnIndex > 0 AndAlso rowEInvoiceData(1, currentColumnIndex) IsNot Nothing Then
                     If String.Compare(rowEInvoiceData(1, currentColumnIndex), _cGutschrift, True) = 0 Then
                         rdbCreditorNote.Checked = True
                     End If

@@ -202,7 +202,7 @@ Public Class frmCreateDocument
         ' same name, and that XML is the e-invoice.
         eInvoiceFilename = filenamePdfZugferd
         If Not String.IsNullOrEmpty(RecipientData.BuyerReference) Then
-            eInvoiceFilename = filenamePdfZugferd.Replace(_cExtensionPdf, _cExtensionXml)
+            eInvoiceFilename = IO.Path.ChangeExtension(filenamePdfZugferd, _cExtensionXml)
         End If
 
         Directory = tboDirectory.Text

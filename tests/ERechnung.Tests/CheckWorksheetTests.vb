@@ -85,6 +85,51 @@ Public Class CheckWorksheetTests
         End Using
     End Sub
 
+    Public Shared ReadOnly Property SheetVariants As IEnumerable(Of Object())
+        Get
+            Return {
+                New Object() {Nothing, New Func(Of frmCheckWorksheet, String)(Function(f) $"{f.tboInvoiceDeliveryStartDate.Text} {f.tboInvoiceDeliveryEndDateAddress.Text}"), "15.03.2024 $F$6"},
+                New Object() {New Action(Of ClosedXML.Excel.IXLWorksheet)(Sub(s)
+                                                                              s.Cell("H3").Value = "Einzelkunde"
+                                                                              s.NamedRange("KundennameStart").SetRefersTo("Rechnung!$H$3")
+                                                                          End Sub),
+                              New Func(Of frmCheckWorksheet, String)(Function(f) $"{f.tboRecipientName.Text} {f.tboInvoicePositionsCellArea.Text}"), "Einzelkunde A10:G13"},
+                New Object() {New Action(Of ClosedXML.Excel.IXLWorksheet)(Sub(s) s.NamedRanges.Add("IBAN", "Rechnung!$H$4")),
+                              New Func(Of frmCheckWorksheet, String)(Function(f) f.tboInvoiceNumber.Text), "RE-2024-0815"},
+                New Object() {New Action(Of ClosedXML.Excel.IXLWorksheet)(Sub(s)
+                                                                              s.Cell("A21").Value = ""
+                                                                              s.Cell("H6").Value = "'12.04.2024"
+                                                                              s.NamedRanges.Add("Fälligkeitsdatum", "Rechnung!$H$6")
+                                                                          End Sub),
+                              New Func(Of frmCheckWorksheet, String)(Function(f) f.tboInvoiceDueDate.Text), "12.04.2024"}}
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' What the form reads from the sheet when it opens: the delivery dates are the invoice date
+    ''' without ranges of their own, a name cell with an empty cell below is the whole address, an
+    ''' empty IBAN cell doesn't stop the other ranges and a due date needs no payment term. Change
+    ''' alters the copy of the sample with ClosedXML, which defines names as Excel does.
+    ''' </summary>
+    <Theory>
+    <MemberData(NameOf(SheetVariants))>
+    Public Sub TheFormTakesTheSheetsValues(Change As Action(Of ClosedXML.Excel.IXLWorksheet), Field As Func(Of frmCheckWorksheet, String), Expected As String)
+        If Change IsNot Nothing Then
+            Using document As New ClosedXML.Excel.XLWorkbook(_Filename)
+                Change(document.Worksheet(_cSheetName))
+                document.Save()
+            End Using
+            Dim excelApplication As New Microsoft.Office.Interop.Excel.Application
+            excelApplication.Workbooks.Open(_Filename)
+            Globals.ThisAddIn = New ThisAddIn(excelApplication)
+        End If
+
+        Using form As New frmCheckWorksheet With {.ActiveSheetName = _cSheetName, .IsDemoversion = True}
+            form.Show()
+            Assert.Equal(Expected, Field(form))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' Abbrechen closes the form whatever its fields hold (Mono validates every field when a form is
     ''' closed), before a check and after one.

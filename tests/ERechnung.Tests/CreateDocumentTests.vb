@@ -109,16 +109,26 @@ Public Class CreateDocumentTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub XRechnungWithBuyerReferenceIsAnXmlBesideThePlainPdf()
+    ''' <summary>
+    ''' A file name that the user ends in ".PDF" keeps the XML beside the PDF too. The control
+    ''' sheet holds the recipient's VAT ID once and the Leitweg-ID.
+    ''' </summary>
+    <Theory>
+    <InlineData(".pdf", "")>
+    <InlineData(".PDF", ".PDF")>
+    Public Sub XRechnungWithBuyerReferenceIsAnXmlBesideThePlainPdf(PdfExtension As String, PatternExtension As String)
         CreateDocument(Sub(form)
                            form.rdbXrechnung.Checked = True
                            form.tboBuyerReference.Text = "991-33333TEST-33"
-                       End Sub)
+                       End Sub, Sub(driver) driver.Fill("tboDirectory", _Folder).Fill("tboFilename", "E-Rechnung_{Rechnungsnummer}" & PatternExtension).Click("btnCreate").Click("OK"))
 
         Dim xml As XDocument = XDocument.Load(OutputFile(".xml"))
         Assert.Equal({_cInvoiceNumber, "991-33333TEST-33"}, {Value(xml, "ExchangedDocument", "ID"), Value(xml, "ApplicableHeaderTradeAgreement", "BuyerReference")})
-        Assert.Empty(EmbeddedFiles(OutputFile(".pdf")))
+        Assert.Empty(EmbeddedFiles(OutputFile(PdfExtension)))
+        Dim control As Object(,) = _Workbook.Worksheets(_cSheetName & "_ZugFerd").UsedRange.Value
+        Dim properties As List(Of Object) = Enumerable.Range(1, control.GetLength(0)).Select(Function(row) control(row, 2)).ToList
+        Assert.Single(properties, "Umsatzsteuer-ID")
+        Assert.Equal("991-33333TEST-33", control(properties.IndexOf("Leitweg-ID") + 1, 3))
     End Sub
 
     <Fact>
@@ -137,13 +147,16 @@ Public Class CreateDocumentTests
 
     ''' <summary>
     ''' The second run takes the folder from the sheet's overview row and writes the new file name
-    ''' pattern into the same row.
+    ''' pattern into the same row, also when a heading that the list had is no longer there.
     ''' </summary>
-    <Fact>
-    Public Sub OverviewRowIsAddedAndUpdatedOnTheSecondRun()
+    <Theory>
+    <InlineData("Belegart")>
+    <InlineData("Art")>
+    Public Sub OverviewRowIsAddedAndUpdatedOnTheSecondRun(DocumentTypeHeading As String)
         CreateDocument()
         ' The folder used last is forgotten, so the sheet's own one must come from its row.
         Functions.DeleteVBSetting(Functions.GetRegKeyDirectory())
+        _Workbook.Worksheets("Übersicht_E_Rechnungen").Range("C1").Value = DocumentTypeHeading
         CreateDocument(Steps:=Sub(driver) driver.Fill("tboFilename", "Rechnung_{Rechnungsnummer}").Click("btnCreate").Click("OK"))
 
         Assert.True(File.Exists(OutputFile(".pdf", "Rechnung_")))
