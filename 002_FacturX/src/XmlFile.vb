@@ -219,7 +219,7 @@ Public Class XmlFile
                         If Not itm.ChargeIndicator Then
                             nodeMcIndicator.InnerText = "false"
                         Else
-                            nodeMcIndicator.InnerText = "true "
+                            nodeMcIndicator.InnerText = "true"
                         End If
 
                         nodeMcChargeIndicator.AppendChild(nodeMcIndicator)
