@@ -8,7 +8,6 @@ Imports FacturX
 ''' because every Get method reads them without a null check.
 ''' </summary>
 Public Class PrepareEInvoice
-    Private Const _cExtensionPdf As String = ".pdf"
     Private Const _cExtensionXml As String = ".xml"
     Private Const _cCategoryCodeStandard As String = "S"
     Private Const _cCategoryCodeExemption As String = "E"
