@@ -239,18 +239,18 @@ Public Class PrepareEInvoice
         Return res
     End Function
 
-    Private Function GetIncludedNotesSeller(client As ClientModel) As List(Of FacturX.IncludedNodeModel)
-        Dim res As List(Of FacturX.IncludedNodeModel) = New List(Of FacturX.IncludedNodeModel)
+    Private Function GetIncludedNotesSeller(client As ClientModel) As List(Of FacturX.IncludedNoteModel)
+        Dim res As List(Of FacturX.IncludedNoteModel) = New List(Of FacturX.IncludedNoteModel)
         Dim formatRegistryNumber As String = "Handelsregister :  {0}"
 
         If Not String.IsNullOrEmpty(client.Management) Then
             ' Management and registry number are both emitted as "REG" notes and appear in this
             ' order.
-            res.Add(New FacturX.IncludedNodeModel With {.SubjectCode = "REG", .Value = client.Management})
+            res.Add(New FacturX.IncludedNoteModel With {.SubjectCode = "REG", .Value = client.Management})
         End If
 
         If Not String.IsNullOrEmpty(client.RegistryNumber) Then
-            res.Add(New FacturX.IncludedNodeModel With {.SubjectCode = "REG", .Value = String.Format(formatRegistryNumber, client.RegistryNumber)})
+            res.Add(New FacturX.IncludedNoteModel With {.SubjectCode = "REG", .Value = String.Format(formatRegistryNumber, client.RegistryNumber)})
         End If
 
         Return res
@@ -311,14 +311,14 @@ Public Class PrepareEInvoice
 
             ' The occurrence date is the delivery end date, the same value as the billing period
             ' end.
-            .OccurenceDateTime = _InvoiceHeaderData.DeliveryEndDateAsString
+            .OccurrenceDateTime = _InvoiceHeaderData.DeliveryEndDateAsString
             .BillingSpecifiedPeriodStart = _InvoiceHeaderData.DeliveryStartDateAsString
             .BillingSpecifiedPeriodEnd = _InvoiceHeaderData.DeliveryEndDateAsString
 
             .LineTotalAmount = _InvoiceHeaderData.NetValueAsString
             .TaxBasisTotalAmount = Functions.GetFormattedNumberString(_TaxBasisTotalAmount)
-            .TaxCalculatedAmonut = _InvoiceHeaderData.TaxValueAsString
-            .GrandTotalamount = _InvoiceHeaderData.TotalValueAsString
+            .TaxCalculatedAmount = _InvoiceHeaderData.TaxValueAsString
+            .GrandTotalAmount = _InvoiceHeaderData.TotalValueAsString
             ' The due amount is always the grand total, so no prepaid amount is deducted.
             .DuePayableAmount = _InvoiceHeaderData.TotalValueAsString
 
@@ -353,10 +353,10 @@ Public Class PrepareEInvoice
     End Function
 
 
-    Private Function GetIncludedNotesInvoiceHeader() As List(Of FacturX.IncludedNodeModel)
-        Dim res As List(Of FacturX.IncludedNodeModel) = New List(Of FacturX.IncludedNodeModel)
+    Private Function GetIncludedNotesInvoiceHeader() As List(Of FacturX.IncludedNoteModel)
+        Dim res As List(Of FacturX.IncludedNoteModel) = New List(Of FacturX.IncludedNoteModel)
         If Not String.IsNullOrEmpty(_InvoiceHeaderData.Remark) Then
-            res.Add(New FacturX.IncludedNodeModel With {.SubjectCode = "ACB", .Value = _InvoiceHeaderData.Remark})
+            res.Add(New FacturX.IncludedNoteModel With {.SubjectCode = "ACB", .Value = _InvoiceHeaderData.Remark})
         End If
 
         Return res

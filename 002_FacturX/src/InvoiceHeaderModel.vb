@@ -10,7 +10,7 @@ Public Class InvoiceHeaderModel
     Public Property PaymentReference As String
     Public Property PaymentTermsDescription As String
     Public Property DueDateTime As String
-    Public Property OccurenceDateTime As String
+    Public Property OccurrenceDateTime As String
     Public Property BillingSpecifiedPeriodStart As String
     Public Property BillingSpecifiedPeriodEnd As String
 
@@ -18,14 +18,14 @@ Public Class InvoiceHeaderModel
     Public Property ChargeTotalAmount As String
     Public Property AllowanceTotalAmount As String
     Public Property TaxBasisTotalAmount As String
-    Public Property TaxCalculatedAmonut As String
+    Public Property TaxCalculatedAmount As String
     Public Property TaxTotalAmount As String
     Public Property TaxRatePercent As String
-    Public Property GrandTotalamount As String
+    Public Property GrandTotalAmount As String
     Public Property DuePayableAmount As String
 
     Public Property InvoiceReferencedDocumentNumber As String
     Public Property InvoiceReferencedDocumentDate As String
 
-    Public Property IncludedNotes As List(Of IncludedNodeModel)
+    Public Property IncludedNotes As List(Of IncludedNoteModel)
 End Class

@@ -38,5 +38,5 @@ Public Class TradePartyModel
     Public Property BankAccountName As String
     Public Property DirectDebitMandateID As String
 
-    Public Property IncludedNotes As List(Of IncludedNodeModel)
+    Public Property IncludedNotes As List(Of IncludedNoteModel)
 End Class

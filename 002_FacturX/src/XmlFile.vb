@@ -60,7 +60,7 @@ Public Class XmlFile
     Public Function CreateXmlFile() As Boolean
 
         Dim isOK As Boolean = True
-        Dim ExceptionReasonText As String = String.Empty
+        Dim ExemptionReasonText As String = String.Empty
         Dim CategoryCode As String = String.Empty
         Dim PaymentReference As String = String.Empty
 
@@ -145,7 +145,7 @@ Public Class XmlFile
             ' IssueDateTime, because child order in the output is the order of the AppendChild
             ' calls.
             If _Seller.IncludedNotes IsNot Nothing AndAlso _Seller.IncludedNotes.Count > 0 Then
-                For Each itm As IncludedNodeModel In _Seller.IncludedNotes
+                For Each itm As IncludedNoteModel In _Seller.IncludedNotes
                     Dim nodeMcIncludedNote As XmlElement = xmlDocumentX.CreateElement(NamespaceRam.Prefix, "IncludedNote", NamespaceRam.NamespaceName)
                     Dim nodeMcContent As XmlElement = xmlDocumentX.CreateElement(NamespaceRam.Prefix, "Content", NamespaceRam.NamespaceName)
                     Dim nodeMcSubjectCode As XmlElement = xmlDocumentX.CreateElement(NamespaceRam.Prefix, "SubjectCode", NamespaceRam.NamespaceName)
@@ -158,7 +158,7 @@ Public Class XmlFile
             End If
 
             If _InvoiceHeader.IncludedNotes IsNot Nothing AndAlso _InvoiceHeader.IncludedNotes.Count > 0 Then
-                For Each itm As IncludedNodeModel In _InvoiceHeader.IncludedNotes
+                For Each itm As IncludedNoteModel In _InvoiceHeader.IncludedNotes
                     Dim nodeMcIncludedNote As XmlElement = xmlDocumentX.CreateElement(NamespaceRam.Prefix, "IncludedNote", NamespaceRam.NamespaceName)
                     Dim nodeMcContent As XmlElement = xmlDocumentX.CreateElement(NamespaceRam.Prefix, "Content", NamespaceRam.NamespaceName)
                     Dim nodeMcSubjectCode As XmlElement = xmlDocumentX.CreateElement(NamespaceRam.Prefix, "SubjectCode", NamespaceRam.NamespaceName)
@@ -504,9 +504,9 @@ Public Class XmlFile
                 nodeMcPostalTradeAddress6.AppendChild(nodeMcAddressLineOne6)
             End If
             If Not String.IsNullOrEmpty(_Buyer.AddressLineTwo) Then
-                Dim nodeMcAddressLinetwo6 As XmlElement = xmlDocumentX.CreateElement(NamespaceRam.Prefix, "LineTwo", NamespaceRam.NamespaceName)
-                nodeMcAddressLinetwo6.InnerText = _Buyer.AddressLineTwo
-                nodeMcPostalTradeAddress6.AppendChild(nodeMcAddressLinetwo6)
+                Dim nodeMcAddressLineTwo6 As XmlElement = xmlDocumentX.CreateElement(NamespaceRam.Prefix, "LineTwo", NamespaceRam.NamespaceName)
+                nodeMcAddressLineTwo6.InnerText = _Buyer.AddressLineTwo
+                nodeMcPostalTradeAddress6.AppendChild(nodeMcAddressLineTwo6)
             End If
             If Not String.IsNullOrEmpty(_Buyer.AddressLineThree) Then
                 Dim nodeMcAddressLineThree6 As XmlElement = xmlDocumentX.CreateElement(NamespaceRam.Prefix, "LineThree", NamespaceRam.NamespaceName)
@@ -641,12 +641,12 @@ Public Class XmlFile
             End If
             ' The delivery date is optional and uses the same eight-digit format as the issue
             ' date.
-            If Not String.IsNullOrEmpty(InvoiceHeader.OccurenceDateTime) Then
+            If Not String.IsNullOrEmpty(InvoiceHeader.OccurrenceDateTime) Then
                 Dim nodeMcActualDeliverySupplyChainEvent As XmlElement = xmlDocumentX.CreateElement(NamespaceRam.Prefix, "ActualDeliverySupplyChainEvent", NamespaceRam.NamespaceName)
                 Dim nodeMcOccurrenceDateTime As XmlElement = xmlDocumentX.CreateElement(NamespaceRam.Prefix, "OccurrenceDateTime", NamespaceRam.NamespaceName)
                 Dim nodeMcDateTimeString12 As XmlElement = xmlDocumentX.CreateElement(NamespaceUdt.Prefix, "DateTimeString", NamespaceUdt.NamespaceName)
                 nodeMcDateTimeString12.SetAttribute("format", "102")
-                nodeMcDateTimeString12.InnerText = InvoiceHeader.OccurenceDateTime
+                nodeMcDateTimeString12.InnerText = InvoiceHeader.OccurrenceDateTime
                 nodeMcOccurrenceDateTime.AppendChild(nodeMcDateTimeString12)
                 nodeMcActualDeliverySupplyChainEvent.AppendChild(nodeMcOccurrenceDateTime)
                 nodeMcApplicableHeaderTradeDelivery.AppendChild(nodeMcActualDeliverySupplyChainEvent)
@@ -755,10 +755,10 @@ Public Class XmlFile
 
                 ' An ExemptionReason appears only for a zero rate with a non-empty reason text
                 ' from the seller.
-                ExceptionReasonText = GetExemptionReasonText(itm.TaxRate)
-                If Not String.IsNullOrEmpty(ExceptionReasonText) Then
+                ExemptionReasonText = GetExemptionReasonText(itm.TaxRate)
+                If Not String.IsNullOrEmpty(ExemptionReasonText) Then
                     Dim nodeMcExemptionReason1 As XmlElement = xmlDocumentX.CreateElement(NamespaceRam.Prefix, "ExemptionReason", NamespaceRam.NamespaceName)
-                    nodeMcExemptionReason1.InnerText = ExceptionReasonText
+                    nodeMcExemptionReason1.InnerText = ExemptionReasonText
                     nodeMcApplicableTradeTax7.AppendChild(nodeMcExemptionReason1)
                 End If
 
@@ -911,7 +911,7 @@ Public Class XmlFile
             nodeMcTaxTotalAmount.InnerText = InvoiceHeader.TaxTotalAmount
             nodeMcSpecifiedTradeSettlementHeaderMonetarySummation1.AppendChild(nodeMcTaxTotalAmount)
             Dim nodeMcGrandTotalAmount As XmlElement = xmlDocumentX.CreateElement(NamespaceRam.Prefix, "GrandTotalAmount", NamespaceRam.NamespaceName)
-            nodeMcGrandTotalAmount.InnerText = InvoiceHeader.GrandTotalamount
+            nodeMcGrandTotalAmount.InnerText = InvoiceHeader.GrandTotalAmount
             nodeMcSpecifiedTradeSettlementHeaderMonetarySummation1.AppendChild(nodeMcGrandTotalAmount)
             Dim nodeMcDuePayableAmount As XmlElement = xmlDocumentX.CreateElement(NamespaceRam.Prefix, "DuePayableAmount", NamespaceRam.NamespaceName)
             nodeMcDuePayableAmount.InnerText = InvoiceHeader.DuePayableAmount

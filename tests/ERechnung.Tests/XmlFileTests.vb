@@ -29,7 +29,7 @@ Public Class XmlFileTests
             .ShipTo = New TradePartyModel,
             .InvoiceHeader = New InvoiceHeaderModel With {.InvoiceNumber = "R-2026-001", .InvoiceDate = "20261215", .LineTotalAmount = "300.00",
                 .ChargeTotalAmount = "0.00", .AllowanceTotalAmount = "0.00", .TaxBasisTotalAmount = "300.00", .TaxTotalAmount = "33.00",
-                .GrandTotalamount = "333.00", .DuePayableAmount = "333.00"},
+                .GrandTotalAmount = "333.00", .DuePayableAmount = "333.00"},
             .InvoicePositions = New List(Of InvoicePositionModel) From {
                 Position("1", "Beratung", "100.00", 19D, "200.00"), Position("2", "Buch", "50.00", 7D, "100.00")},
             .InvoiceTaxes = New List(Of InvoiceTaxModel) From {
