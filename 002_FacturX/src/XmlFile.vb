@@ -532,7 +532,6 @@ Public Class XmlFile
                     nodeMcURIID5.SetAttribute("schemeID", "EM")
                     nodeMcURIID5.InnerText = _Buyer.DefinedTradeContactEmail
                     nodeMcURIUniversalCommunication5.AppendChild(nodeMcURIID5)
-                    nodeMcSellerTradeParty.AppendChild(nodeMcURIUniversalCommunication5)
                     nodeMcBuyerTradeParty.AppendChild(nodeMcURIUniversalCommunication5)
                 End If
 
