@@ -153,13 +153,13 @@ Public Class ControlWorksheet
         Return False
     End Function
 
-    Public Sub FormatCurrencyValues(ByVal RowNumbers As List(Of Integer), ByVal ColumnLetterB As String)
+    Public Sub FormatCurrencyValues(ByVal RowNumbers As List(Of Integer), ByVal ColumnLetter As String)
         If _excWsh IsNot Nothing Then
             For Each RowNumber As Integer In RowNumbers
                 ' The cell address is the column letter plus the row, for example "D" and 7 give
                 ' D7. NumberFormat uses English separators, and Excel displays them in the local
                 ' format.
-                _excWsh.Range(ColumnLetterB & RowNumber, Reflection.Missing.Value).NumberFormat = "#,##0.00 €"
+                _excWsh.Range(ColumnLetter & RowNumber, Reflection.Missing.Value).NumberFormat = "#,##0.00 €"
             Next
 
         Else

@@ -713,11 +713,11 @@ Public Class Functions
         ' Die erste Zahl im Käuferreferenz muss eine Leitweg-ID sein
         Dim PartValues As String() = BuyerReference.Split("-"c)
         ' These limits apply to the whole reference, hyphens included.
-        Dim LBound As Integer = 5
-        Dim UBound As Integer = 46
+        Dim MinLength As Integer = 5
+        Dim MaxLength As Integer = 46
 
         ' eigentlich sind nur Ziffern im ersten Teil zugelassen
-        If BuyerReference.Length >= LBound And BuyerReference.Length <= UBound Then
+        If BuyerReference.Length >= MinLength And BuyerReference.Length <= MaxLength Then
             If PartValues.Length > 0 And PartValues.Length <= 3 Then
                 ' The first part must be 2 to 12 digits. The last part must be exactly 2 digits,
                 ' which are the check value tested by CheckLastDigits. "991-ABC-12" has the right
@@ -748,7 +748,7 @@ Public Class Functions
         Dim CharValue As Integer
         Dim CharConverted As Integer
         Dim Rest As Integer
-        Dim precedingText As String = BuyerReference.ToUpper().Replace("-", String.Empty)
+        Dim ReferenceWithoutHyphens As String = BuyerReference.ToUpper().Replace("-", String.Empty)
 
         ' Details: https://test-xrechnung.bmi.bund.de/EndVerbraucherNeu/visa.html
         ' Die letzten beiden Ziffern des Käuferreferenz müssen mit einem Prüfwert korrespondieren. Dieser ist gerade so ermittelt, dass mit dem gesamten Käuferreferenz eine bestimmte Berechnung einen Wert von 1 ergibt. Um das zu ermöglichen, ist es erforderlich jeden Buchstaben durch eine bestimmte Ziffernfolge zu ersetzen. (A ist danach 10 und Z ist 35.) Es ist zu beachten, dass die Buchstaben A bis Z nicht Teil des Leitweg-ID sein können, somit entfällt dort die Ersetzungsregel. 
@@ -759,7 +759,7 @@ Public Class Functions
         ' •z.B. Z durch 35 
         ' • Sonderzeichen # entfällt
 
-        For Each Character As Char In precedingText
+        For Each Character As Char In ReferenceWithoutHyphens
             If Char.IsDigit(Character) Then
                 BuyerRef.Append(Character) ' Numerische Zeichen direkt hinzufügen
             Else

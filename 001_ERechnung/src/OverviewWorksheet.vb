@@ -15,7 +15,7 @@ Public Class OverviewWorksheet
     Private _excWb As Excel.Workbook
     Private _loEInvoices As Excel.ListObject
 
-    Private _HasListObjectedBeenCreated As Boolean
+    Private _HasListObjectBeenCreated As Boolean
     Private _Captions As List(Of String)
 
 
@@ -137,7 +137,7 @@ Public Class OverviewWorksheet
             ' xlYes marks row 1 of the range as the header, so only row 2 becomes the data body.
             _loEInvoices = _excWsh.ListObjects.Add(Excel.XlListObjectSourceType.xlSrcRange, rng, Type.Missing, Excel.XlYesNoGuess.xlYes, Type.Missing)
             _loEInvoices.Name = _cListObjectName
-            _HasListObjectedBeenCreated = True
+            _HasListObjectBeenCreated = True
         Catch ex As Exception
             Throw
         End Try
@@ -167,7 +167,7 @@ Public Class OverviewWorksheet
 
     End Sub
 
-    Public Function GetHeaderRowRange()
+    Public Function GetHeaderRowValues()
         If _loEInvoices Is Nothing Then _loEInvoices = _excWsh.ListObjects(_cListObjectName)
         Return _loEInvoices.HeaderRowRange.Value
     End Function
@@ -187,7 +187,7 @@ Public Class OverviewWorksheet
         Dim result As Integer
         ' A table this instance just created has only the single blank data row from
         ' GetRangeListObject, so index 1 is returned without searching column 1.
-        If _HasListObjectedBeenCreated Then
+        If _HasListObjectBeenCreated Then
             result = 1
         Else
             result = GetRowIndexByWorksheetName(WorksheetName)

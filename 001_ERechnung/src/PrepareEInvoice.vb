@@ -107,7 +107,7 @@ Public Class PrepareEInvoice
     ''' </summary>
     Public Function CreateEInvoice(FilenamePdfTemp As String, FilenamePdfZugferd As String) As Boolean
         Dim retVal As Boolean = True
-        Dim createFazturX As CreateEInvoice = New CreateEInvoice
+        Dim createFacturX As CreateEInvoice = New CreateEInvoice
         _ErrorMessage = String.Empty
 
         Dim isXInvoice As Boolean
@@ -116,7 +116,7 @@ Public Class PrepareEInvoice
             isXInvoice = True
         End If
 
-        With createFazturX
+        With createFacturX
             .IsXInvoice = isXInvoice
             .Namespaces = GetAllNamespaces()
             .BuyerReference = _RecipientData.BuyerReference

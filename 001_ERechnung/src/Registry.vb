@@ -152,15 +152,15 @@ Public Class Registry
             SubKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(_SubKey, True)
 
             If SubKey Is Nothing Then
-                Dim subKeyUser As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-                Dim subKeySoftware As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software/" & GetDeveloper, True)
+                Dim subKeySoftware As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+                Dim subKeyDeveloper As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software/" & GetDeveloper, True)
 
-                If subKeySoftware Is Nothing Then
-                    subKeySoftware = subKeyUser.CreateSubKey(GetDeveloper)
+                If subKeyDeveloper Is Nothing Then
+                    subKeyDeveloper = subKeySoftware.CreateSubKey(GetDeveloper)
                 End If
-                SubKey = subKeySoftware.CreateSubKey(GetApplicationName)
+                SubKey = subKeyDeveloper.CreateSubKey(GetApplicationName)
+                subKeyDeveloper.Close()
                 subKeySoftware.Close()
-                subKeyUser.Close()
             End If
 
             SubKey.SetValue(keyName, keyValue)

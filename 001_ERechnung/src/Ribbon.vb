@@ -108,8 +108,8 @@ Public Class Ribbon
             ' Each check shows its own message and returns False. AndAlso skips the database check
             ' when the workbook check has already failed.
             If CheckWorkbook(excApp) AndAlso CheckAccessDatabase() Then
-                Dim excWsh As String = GetActiveSheetName(excApp)
-                OpenFormCheckWorksheet(excWsh)
+                Dim activeSheetName As String = GetActiveSheetName(excApp)
+                OpenFormCheckWorksheet(activeSheetName)
             End If
 
         Catch ex As Exception

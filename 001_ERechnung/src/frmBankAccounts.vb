@@ -176,12 +176,12 @@ Public Class frmBankAccounts
     ' --------------------------------------------------------------------------------
     Private Function DeletingBankAccount(BankAccountId As Integer) As Boolean
         Dim Deleting As Boolean
-        Dim DialogResult As DialogResult
+        Dim answer As DialogResult
 
-        DialogResult = AskUser("Möchten Sie die ausgewählte Bankverbindung tatsächlich löschen?")
+        answer = AskUser("Möchten Sie die ausgewählte Bankverbindung tatsächlich löschen?")
 
         ' Only Yes deletes. Any other answer returns False, so the list is not reloaded.
-        If DialogResult = DialogResult.Yes Then
+        If answer = DialogResult.Yes Then
             Deleting = DeleteBankAccountByID(BankAccountId)
         End If
         DeletingBankAccount = Deleting

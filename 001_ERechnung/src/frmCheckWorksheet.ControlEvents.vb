@@ -6,195 +6,195 @@ Partial Public Class frmCheckWorksheet
 #Region "Methods for address changes"
 
     ''' <summary>
-    ''' GetCellAdress must run first, because the value is then read from the address text it has
+    ''' GetCellAddress must run first, because the value is then read from the address text it has
     ''' just written. Setting the text in code does not raise Validating, so the value is read here
     ''' directly instead of through the Validated handler. The same two-step pattern holds for every
     ''' button below.
     ''' </summary>
     Private Sub btnRangeRecipientVatID_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeRecipientVatID.Click
 
-        GetCellAdress(tboRecipientVatIDAddress, "Zelle mit Umsatzsteuer-ID des Kunden auswählen")
+        GetCellAddress(tboRecipientVatIDAddress, "Zelle mit Umsatzsteuer-ID des Kunden auswählen")
         GetSingleValueFromRange(tboRecipientVatID, tboRecipientVatIDAddress.Text)
 
     End Sub
 
     Private Sub btnRangeInvoiceOrderNumber_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeInvoiceOrderNumber.Click
 
-        GetCellAdress(tboInvoiceOrderNumberAddress, "Zelle mit Rechnungsnummer auswählen")
+        GetCellAddress(tboInvoiceOrderNumberAddress, "Zelle mit Rechnungsnummer auswählen")
         GetSingleValueFromRange(tboInvoiceOrderNumber, tboInvoiceOrderNumberAddress.Text)
 
     End Sub
 
     Private Sub btnRangeInvoiceDeliveryStartDate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeInvoiceDeliveryStartDate.Click
 
-        GetCellAdress(tboInvoiceDeliveryStartDateAddress, "Zelle mit Leistungsbeginn auswählen")
+        GetCellAddress(tboInvoiceDeliveryStartDateAddress, "Zelle mit Leistungsbeginn auswählen")
         GetSingleValueFromRange(tboInvoiceDeliveryStartDate, tboInvoiceDeliveryStartDateAddress.Text)
 
     End Sub
 
     Private Sub btnRangeInvoiceDeliveryEndDate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeInvoiceDeliveryEndDate.Click
 
-        GetCellAdress(tboInvoiceDeliveryEndDateAddress, "Zelle mit Leistungende auswählen")
+        GetCellAddress(tboInvoiceDeliveryEndDateAddress, "Zelle mit Leistungende auswählen")
         GetSingleValueFromRange(tboInvoiceDeliveryEndDate, tboInvoiceDeliveryEndDateAddress.Text)
 
     End Sub
 
     Private Sub btnRangeInvoicePaymentTerm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeInvoicePaymentTerm.Click
 
-        GetCellAdress(tboInvoicePaymentTermAddress, "Zelle mit Zahlungskondition auswählen")
+        GetCellAddress(tboInvoicePaymentTermAddress, "Zelle mit Zahlungskondition auswählen")
         GetSingleValueFromRange(tboInvoicePaymentTerm, tboInvoicePaymentTermAddress.Text)
 
     End Sub
 
     Private Sub btnRangeInvoicePaymentReference_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeInvoicePaymentReference.Click
 
-        GetCellAdress(tboInvoicePaymentReferenceAddress, "Zelle mit Verwendungszweck auswählen")
+        GetCellAddress(tboInvoicePaymentReferenceAddress, "Zelle mit Verwendungszweck auswählen")
         GetSingleValueFromRange(tboInvoicePaymentReference, tboInvoicePaymentReferenceAddress.Text)
 
     End Sub
 
     Private Sub btnRangeInvoiceRemark_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeInvoiceRemark.Click
 
-        GetCellAdress(tboInvoiceRemarkAddress, "Zelle mit Bemerkung auswählen")
+        GetCellAddress(tboInvoiceRemarkAddress, "Zelle mit Bemerkung auswählen")
         GetSingleValueFromRange(tboInvoiceRemark, tboInvoiceRemarkAddress.Text)
 
     End Sub
 
     Private Sub btnRangeSurcharge1Description_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeSurcharge1Description.Click
 
-        GetCellAdress(tboSurcharge1DescriptionAddress, "Zelle mit Bezeichnung für Zuschlag 1 auswählen")
+        GetCellAddress(tboSurcharge1DescriptionAddress, "Zelle mit Bezeichnung für Zuschlag 1 auswählen")
         GetSingleValueFromRange(tboSurcharge1Description, tboSurcharge1DescriptionAddress.Text)
 
     End Sub
 
     Private Sub btnRangeSurcharge1BasisAmount_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeSurcharge1BasisAmount.Click
 
-        GetCellAdress(tboSurcharge1BasisAmountAddress, "Zelle mit Basisbetrag für Zuschlag 1 auswählen")
+        GetCellAddress(tboSurcharge1BasisAmountAddress, "Zelle mit Basisbetrag für Zuschlag 1 auswählen")
         GetSingleValueFromRange(tboSurcharge1BasisAmount, tboSurcharge1BasisAmountAddress.Text)
 
     End Sub
 
     Private Sub btnRangeSurcharge1Amount_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeSurcharge1Amount.Click
 
-        GetCellAdress(tboSurcharge1AmountAddress, "Zelle mit Betrag für Zuschlag 1 auswählen")
+        GetCellAddress(tboSurcharge1AmountAddress, "Zelle mit Betrag für Zuschlag 1 auswählen")
         GetSingleValueFromRange(tboSurcharge1Amount, tboSurcharge1AmountAddress.Text)
 
     End Sub
 
     Private Sub btnRangeSurcharge2Description_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeSurcharge2Description.Click
 
-        GetCellAdress(tboSurcharge2DescriptionAddress, "Zelle mit Bezeichnung für Zuschlag 2 auswählen")
+        GetCellAddress(tboSurcharge2DescriptionAddress, "Zelle mit Bezeichnung für Zuschlag 2 auswählen")
         GetSingleValueFromRange(tboSurcharge2Description, tboSurcharge2DescriptionAddress.Text)
 
     End Sub
 
     Private Sub btnRangeSurcharge2BasisAmount_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeSurcharge2BasisAmount.Click
 
-        GetCellAdress(tboSurcharge2BasisAmountAddress, "Zelle mit Basisbetrag für Zuschlag 2 auswählen")
+        GetCellAddress(tboSurcharge2BasisAmountAddress, "Zelle mit Basisbetrag für Zuschlag 2 auswählen")
         GetSingleValueFromRange(tboSurcharge2BasisAmount, tboSurcharge2BasisAmountAddress.Text)
 
     End Sub
 
     Private Sub btnRangeSurcharge2Amount_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeSurcharge2Amount.Click
 
-        GetCellAdress(tboSurcharge2AmountAddress, "Zelle mit Betrag für Zuschlag 2 auswählen")
+        GetCellAddress(tboSurcharge2AmountAddress, "Zelle mit Betrag für Zuschlag 2 auswählen")
         GetSingleValueFromRange(tboSurcharge2Amount, tboSurcharge2AmountAddress.Text)
 
     End Sub
 
     Private Sub btnRangeDiscount1Description_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeDiscount1Description.Click
 
-        GetCellAdress(tboDiscount1DescriptionAddress, "Zelle mit Bezeichnung für Abschlag 1 auswählen")
+        GetCellAddress(tboDiscount1DescriptionAddress, "Zelle mit Bezeichnung für Abschlag 1 auswählen")
         GetSingleValueFromRange(tboDiscount1Description, tboDiscount1DescriptionAddress.Text)
 
     End Sub
 
     Private Sub btnRangeDiscount1BasisAmount_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeDiscount1BasisAmount.Click
 
-        GetCellAdress(tboDiscount1BasisAmountAddress, "Zelle mit Basisbetrag für Abschlag 1 auswählen")
+        GetCellAddress(tboDiscount1BasisAmountAddress, "Zelle mit Basisbetrag für Abschlag 1 auswählen")
         GetSingleValueFromRange(tboDiscount1BasisAmount, tboDiscount1BasisAmountAddress.Text)
 
     End Sub
 
     Private Sub btnRangeDiscount1Amount_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeDiscount1Amount.Click
 
-        GetCellAdress(tboDiscount1AmountAddress, "Zelle mit Betrag für Abschlag 1 auswählen")
+        GetCellAddress(tboDiscount1AmountAddress, "Zelle mit Betrag für Abschlag 1 auswählen")
         GetSingleValueFromRange(tboDiscount1Amount, tboDiscount1AmountAddress.Text)
 
     End Sub
 
     Private Sub btnRangeDiscount2Description_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeDiscount2Description.Click
 
-        GetCellAdress(tboDiscount2DescriptionAddress, "Zelle mit Bezeichnung für Abschlag 2 auswählen")
+        GetCellAddress(tboDiscount2DescriptionAddress, "Zelle mit Bezeichnung für Abschlag 2 auswählen")
         GetSingleValueFromRange(tboDiscount2Description, tboDiscount2DescriptionAddress.Text)
 
     End Sub
 
     Private Sub btnRangeDiscount2BasisAmount_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeDiscount2BasisAmount.Click
 
-        GetCellAdress(tboDiscount2BasisAmountAddress, "Zelle mit Basisbetrag für Abschlag 2 auswählen")
+        GetCellAddress(tboDiscount2BasisAmountAddress, "Zelle mit Basisbetrag für Abschlag 2 auswählen")
         GetSingleValueFromRange(tboDiscount2BasisAmount, tboDiscount2BasisAmountAddress.Text)
 
     End Sub
 
     Private Sub btnRangeDiscount2Amount_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeDiscount2Amount.Click
 
-        GetCellAdress(tboDiscount2AmountAddress, "Zelle mit Betrag für Abschlag 2 auswählen")
+        GetCellAddress(tboDiscount2AmountAddress, "Zelle mit Betrag für Abschlag 2 auswählen")
         GetSingleValueFromRange(tboDiscount2Amount, tboDiscount2AmountAddress.Text)
 
     End Sub
 
     Private Sub btnRangeInvoiceDueDate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeInvoiceDueDate.Click
 
-        GetCellAdress(tboInvoiceDueDateAddress, "Zelle mit Fälligkeitsdatum auswählen")
+        GetCellAddress(tboInvoiceDueDateAddress, "Zelle mit Fälligkeitsdatum auswählen")
         GetSingleValueFromRange(tboInvoiceDueDate, tboInvoiceDueDateAddress.Text)
 
     End Sub
 
     Private Sub btnRangeInvoiceOriginalInvoiceNumber_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeInvoiceOriginalInvoiceNumber.Click
 
-        GetCellAdress(tboInvoiceOriginalInvoiceNumberAddress, "Zelle mit der ursprünglichen Rechnungsnummer auswählen")
+        GetCellAddress(tboInvoiceOriginalInvoiceNumberAddress, "Zelle mit der ursprünglichen Rechnungsnummer auswählen")
         GetSingleValueFromRange(tboInvoiceOriginalInvoiceNumber, tboInvoiceOriginalInvoiceNumberAddress.Text)
 
     End Sub
 
     Private Sub btnRangeInvoiceOriginalInvoiceDate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeInvoiceOriginalInvoiceDate.Click
 
-        GetCellAdress(tboInvoiceOriginalInvoiceDateAddress, "Zelle mit dem ursprünglichen Rechnungsdatum auswählen")
+        GetCellAddress(tboInvoiceOriginalInvoiceDateAddress, "Zelle mit dem ursprünglichen Rechnungsdatum auswählen")
         GetSingleValueFromRange(tboInvoiceOriginalInvoiceDate, tboInvoiceOriginalInvoiceDateAddress.Text)
 
     End Sub
 
     Private Sub btnRangeSupplierID_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeSupplierID.Click
 
-        GetCellAdress(tboSupplierIDAddress, "Zelle mit der Lieferantenkennung oder Nummer beim Lieferanten auswählen")
+        GetCellAddress(tboSupplierIDAddress, "Zelle mit der Lieferantenkennung oder Nummer beim Lieferanten auswählen")
         GetSingleValueFromRange(tboSupplierID, tboSupplierIDAddress.Text)
 
     End Sub
 
     Private Sub btnRangeRecipientReference_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeRecipientReference.Click
 
-        GetCellAdress(tboRecipientReferenceAddress, "Zelle mit der Mandatsreferenz auswählen")
+        GetCellAddress(tboRecipientReferenceAddress, "Zelle mit der Mandatsreferenz auswählen")
         GetSingleValueFromRange(tboRecipientReference, tboRecipientReferenceAddress.Text)
 
     End Sub
 
     Private Sub btnRangeRecipientIban_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRangeRecipientIban.Click
 
-        GetCellAdress(tboRecipientIbanAddress, "Zelle mit der IBAN des Empfängers auswählen")
+        GetCellAddress(tboRecipientIbanAddress, "Zelle mit der IBAN des Empfängers auswählen")
         GetSingleValueFromRange(tboRecipientIban, tboRecipientIbanAddress.Text)
 
     End Sub
 
     ''' <summary>
-    ''' Shared Validating handler for the single-cell address boxes. If ValidateSingleCellAdress
+    ''' Shared Validating handler for the single-cell address boxes. If ValidateSingleCellAddress
     ''' sets e.Cancel, focus stays in the box and its Validated handler does not run, so no value is
     ''' read from an invalid address. The net, tax and total addresses and tboInvoiceNumberAddress
     ''' are not in this list. They reach their Validated handlers without this check.
     ''' </summary>
     Private Sub tboCellAddress_Validating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles tboRecipientIDAddress.Validating, tboRecipientIbanAddress.Validating, tboRecipientReferenceAddress.Validating, tboRecipientVatIDAddress.Validating, tboRecipientCityAddress.Validating, tboRecipientPostalCodeAddress.Validating, tboRecipientStreetAddress.Validating, tboRecipientNameAddress.Validating, tboInvoicePaymentReferenceAddress.Validating, tboInvoiceOrderNumberAddress.Validating, tboInvoiceDateAddress.Validating, tboInvoiceDueDateAddress.Validating, tboInvoicePaymentTermAddress.Validating, tboInvoiceDeliveryEndDateAddress.Validating, tboInvoiceDeliveryStartDateAddress.Validating, tboInvoiceOriginalInvoiceDateAddress.Validating, tboInvoiceOriginalInvoiceNumberAddress.Validating, tboSupplierIDAddress.Validating, tboDeliverToIDAddress.Validating, tboDeliverToStreetAddress.Validating, tboDeliverToNameAddress.Validating, tboInvoiceRemarkAddress.Validating, tboSurcharge1AmountAddress.Validating, tboSurcharge1BasisAmountAddress.Validating, tboSurcharge1DescriptionAddress.Validating, tboDiscount2AmountAddress.Validating, tboDiscount2BasisAmountAddress.Validating, tboDiscount2DescriptionAddress.Validating, tboDiscount1AmountAddress.Validating, tboDiscount1BasisAmountAddress.Validating, tboDiscount1DescriptionAddress.Validating, tboSurcharge2AmountAddress.Validating, tboSurcharge2BasisAmountAddress.Validating, tboSurcharge2DescriptionAddress.Validating
 
-        ValidateSingleCellAdress(sender, e)
+        ValidateSingleCellAddress(sender, e)
 
     End Sub
 
@@ -205,9 +205,9 @@ Partial Public Class frmCheckWorksheet
 
         ' The name cell yields a whole RecipientModel rather than one value. That model is handed
         ' to SetControlValuesRecipient instead of being written into a single textbox.
-        Dim _Client As RecipientModel = GetRecipientData(tboRecipientNameAddress.Text)
+        Dim recipient As RecipientModel = GetRecipientData(tboRecipientNameAddress.Text)
 
-        SetControlValuesRecipient(_Client)
+        SetControlValuesRecipient(recipient)
 
     End Sub
 
@@ -243,7 +243,7 @@ Partial Public Class frmCheckWorksheet
     ''' Also covers addresses picked with btnRangeSupplierID, which later read the value a second
     ''' time when the box loses focus.
     ''' </summary>
-    Private Sub tboSupplerIDAddress_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tboSupplierIDAddress.Validated
+    Private Sub tboSupplierIDAddress_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tboSupplierIDAddress.Validated
 
         GetSingleValueFromRange(tboSupplierID, tboSupplierIDAddress.Text)
 
@@ -476,7 +476,7 @@ Partial Public Class frmCheckWorksheet
     ''' Runs only when tboDate_Validating did not cancel, so only text that passed the date check
     ''' gets formatted.
     ''' </summary>
-    Private Sub tboInvoiceDate_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tboInvoiceDate.Validated, tboInvoiceDeliveryEndDate.Validated, tboInvoiceDeliveryStartDate.Validated, tboInvoiceDueDate.Validated, tboInvoiceOriginalInvoiceDate.Validated
+    Private Sub tboDate_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tboInvoiceDate.Validated, tboInvoiceDeliveryEndDate.Validated, tboInvoiceDeliveryStartDate.Validated, tboInvoiceDueDate.Validated, tboInvoiceOriginalInvoiceDate.Validated
 
         FormatTextboxDate(sender)
 
@@ -494,7 +494,7 @@ Partial Public Class frmCheckWorksheet
     ''' Surcharge and discount addresses are single-cell only; unlike net and tax, they have no
     ''' summing path.
     ''' </summary>
-    Private Sub tboSurcharge1DescrptionAddress_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tboSurcharge1DescriptionAddress.Validated
+    Private Sub tboSurcharge1DescriptionAddress_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tboSurcharge1DescriptionAddress.Validated
 
         GetSingleValueFromRange(tboSurcharge1Description, tboSurcharge1DescriptionAddress.Text)
 
@@ -750,7 +750,7 @@ Partial Public Class frmCheckWorksheet
     ''' Double-clicking an address box, including the positions area, selects that range in Excel so
     ''' the user can see which cells are meant.
     ''' </summary>
-    Private Sub tboInvoice_DoubleClick(sender As Object, e As EventArgs) Handles tboRecipientIDAddress.DoubleClick, tboRecipientIbanAddress.DoubleClick, tboRecipientReferenceAddress.DoubleClick, tboRecipientVatIDAddress.DoubleClick, tboRecipientCityAddress.DoubleClick, tboRecipientPostalCodeAddress.DoubleClick, tboRecipientStreetAddress.DoubleClick, tboRecipientNameAddress.DoubleClick, tboInvoicePaymentReferenceAddress.DoubleClick, tboInvoiceOrderNumberAddress.DoubleClick, tboInvoiceDateAddress.DoubleClick, tboInvoiceNumberAddress.DoubleClick, tboInvoiceDueDateAddress.DoubleClick, tboInvoicePaymentTermAddress.DoubleClick, tboInvoiceDeliveryEndDateAddress.DoubleClick, tboInvoiceDeliveryStartDateAddress.DoubleClick, tboInvoiceOriginalInvoiceDateAddress.DoubleClick, tboInvoiceOriginalInvoiceNumberAddress.DoubleClick, tboSupplierIDAddress.DoubleClick, tboInvoiceTotalValueAddress.DoubleClick, tboInvoiceTaxValueAddress.DoubleClick, tboInvoiceNetValueAddress.DoubleClick, tboInvoicePositionsCellArea.DoubleClick, tboDeliverToStreetAddress.DoubleClick, tboDeliverToNameAddress.DoubleClick, tboInvoiceRemarkAddress.DoubleClick, tboSurcharge1AmountAddress.DoubleClick, tboSurcharge1BasisAmountAddress.DoubleClick, tboSurcharge1DescriptionAddress.DoubleClick, tboDiscount2AmountAddress.DoubleClick, tboDiscount2BasisAmountAddress.DoubleClick, tboDiscount2DescriptionAddress.DoubleClick, tboDiscount1AmountAddress.DoubleClick, tboDiscount1BasisAmountAddress.DoubleClick, tboDiscount1DescriptionAddress.DoubleClick, tboSurcharge2AmountAddress.DoubleClick, tboSurcharge2BasisAmountAddress.DoubleClick, tboSurcharge2DescriptionAddress.DoubleClick
+    Private Sub tboCellAddress_DoubleClick(sender As Object, e As EventArgs) Handles tboRecipientIDAddress.DoubleClick, tboRecipientIbanAddress.DoubleClick, tboRecipientReferenceAddress.DoubleClick, tboRecipientVatIDAddress.DoubleClick, tboRecipientCityAddress.DoubleClick, tboRecipientPostalCodeAddress.DoubleClick, tboRecipientStreetAddress.DoubleClick, tboRecipientNameAddress.DoubleClick, tboInvoicePaymentReferenceAddress.DoubleClick, tboInvoiceOrderNumberAddress.DoubleClick, tboInvoiceDateAddress.DoubleClick, tboInvoiceNumberAddress.DoubleClick, tboInvoiceDueDateAddress.DoubleClick, tboInvoicePaymentTermAddress.DoubleClick, tboInvoiceDeliveryEndDateAddress.DoubleClick, tboInvoiceDeliveryStartDateAddress.DoubleClick, tboInvoiceOriginalInvoiceDateAddress.DoubleClick, tboInvoiceOriginalInvoiceNumberAddress.DoubleClick, tboSupplierIDAddress.DoubleClick, tboInvoiceTotalValueAddress.DoubleClick, tboInvoiceTaxValueAddress.DoubleClick, tboInvoiceNetValueAddress.DoubleClick, tboInvoicePositionsCellArea.DoubleClick, tboDeliverToStreetAddress.DoubleClick, tboDeliverToNameAddress.DoubleClick, tboInvoiceRemarkAddress.DoubleClick, tboSurcharge1AmountAddress.DoubleClick, tboSurcharge1BasisAmountAddress.DoubleClick, tboSurcharge1DescriptionAddress.DoubleClick, tboDiscount2AmountAddress.DoubleClick, tboDiscount2BasisAmountAddress.DoubleClick, tboDiscount2DescriptionAddress.DoubleClick, tboDiscount1AmountAddress.DoubleClick, tboDiscount1BasisAmountAddress.DoubleClick, tboDiscount1DescriptionAddress.DoubleClick, tboSurcharge2AmountAddress.DoubleClick, tboSurcharge2BasisAmountAddress.DoubleClick, tboSurcharge2DescriptionAddress.DoubleClick
 
         ' Every control in the Handles list is a TextBox, so the cast of sender holds for all of
         ' them.

@@ -129,7 +129,7 @@ Partial Public Class frmCheckWorksheet
     End Sub
 
 
-    Private Sub GetCellAdress(ByRef tbo As TextBox, Prompt As String)
+    Private Sub GetCellAddress(ByRef tbo As TextBox, Prompt As String)
 
         Dim currentApplication As Excel.Application = Globals.ThisAddIn.Application
 
@@ -141,13 +141,13 @@ Partial Public Class frmCheckWorksheet
 
             ' Type 8 makes Excel return a Range. Any exception from the InputBox or from assigning
             ' its result is swallowed by the empty Catch, and the text box keeps its old text.
-            Dim cellValue As Excel.Range = currentApplication.InputBox(Prompt, "Bereich auswählen", Type:=8)
+            Dim selectedRange As Excel.Range = currentApplication.InputBox(Prompt, "Bereich auswählen", Type:=8)
 
-            If cellValue IsNot Nothing Then
+            If selectedRange IsNot Nothing Then
 
                 ' Sheet names are compared case-insensitively. A range on any other sheet is
                 ' rejected and the text box is not changed.
-                If String.Compare(cellValue.Worksheet.Name, ActiveSheetName, True) <> 0 Then
+                If String.Compare(selectedRange.Worksheet.Name, ActiveSheetName, True) <> 0 Then
 
                     MessageBox.Show($"Der ausgewählte Bereich befindet sich nicht auf dem aktiven Arbeitsblatt. Bitte wählen Sie einen Bereich auf dem Arbeitsblatt '{ActiveSheetName}' aus.", _ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
@@ -156,7 +156,7 @@ Partial Public Class frmCheckWorksheet
                     ' Address(False, False) gives a relative address without dollar signs.
                     ' Multi-area selections come back comma-separated and are stored with
                     ' semicolons, e.g. "A1,C3:C5" becomes "A1;C3;C5".
-                    tbo.Text = cellValue.Address(False, False,,,).Replace(",", ";")
+                    tbo.Text = selectedRange.Address(False, False,,,).Replace(",", ";")
 
                 End If
 

@@ -104,12 +104,12 @@ Partial Public Class frmCheckWorksheet
       ' Only upper-case A1-style ranges pass: "A2:K40" is accepted, but "a2:k40", "$A$2:$K$40" and
       ' "Tabelle1!A2:K40" are not. Column letters are limited to three and row numbers to seven
       ' digits.
-      Dim patterCellRange As String = "^[A-Z]{1,3}\d{1,7}:[A-Z]{1,3}\d{1,7}$"
+      Dim patternCellRange As String = "^[A-Z]{1,3}\d{1,7}:[A-Z]{1,3}\d{1,7}$"
 
       If (tboInvoicePositionsCellArea.TextLength = 0) Then
          errorMessage = "Geben Sie zunächst den Zellbereich mit den Rechnungspositionen einschl. den Überschriften an."
       Else
-         If (Not Regex.Match(tboInvoicePositionsCellArea.Text, patterCellRange).Success) Then
+         If (Not Regex.Match(tboInvoicePositionsCellArea.Text, patternCellRange).Success) Then
             errorMessage = "Geben Sie zunächst einen gültigen Zellbereich mit den Rechnungspositionen einschl. den Überschriften an."
          End If
       End If

@@ -16,7 +16,7 @@ Partial Public Class frmCheckWorksheet
     ''' Defaults are set first, then stored control values and named-range values are read, and only
     ''' after that are the controls filled and the overview worksheet checked.
     ''' </summary>
-    Private Sub frmCreateWorksheet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmCheckWorksheet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         _StillInitializing = False
         _ApplicationName = GetApplicationName()
@@ -58,7 +58,7 @@ Partial Public Class frmCheckWorksheet
     End Function
 
     Private Sub btnRangeFirstCellRecipient_Click(sender As Object, e As EventArgs) Handles btnRangeFirstCellRecipient.Click
-        GetCellAdress(tboRecipientNameAddress, "Erste Zelle des Empfängerbereichs auswählen")
+        GetCellAddress(tboRecipientNameAddress, "Erste Zelle des Empfängerbereichs auswählen")
 
         ' check to avoid error
         If tboRecipientNameAddress.TextLength > 0 Then
@@ -72,21 +72,21 @@ Partial Public Class frmCheckWorksheet
     Private Sub btnRangeFirstCellInvoicePosition_Click(sender As Object, e As EventArgs) Handles btnRangeFirstCellInvoicePosition.Click
         ' The selection must include the header row, and analysing the positions area depends on
         ' the address just entered.
-        GetCellAdress(tboInvoicePositionsCellArea, "Zellbereich mit Rechnungspositionen einschl. der Überschriften auswählen")
+        GetCellAddress(tboInvoicePositionsCellArea, "Zellbereich mit Rechnungspositionen einschl. der Überschriften auswählen")
 
         AnalyzeCellPositionsArea()
 
     End Sub
 
     Private Sub btnRangeRecipientStreet_Click(sender As Object, e As EventArgs) Handles btnRangeRecipientStreet.Click
-        GetCellAdress(tboRecipientStreetAddress, "Zelle mit Straße auswählen")
+        GetCellAddress(tboRecipientStreetAddress, "Zelle mit Straße auswählen")
 
         GetSingleValueFromRange(tboRecipientStreet, tboRecipientStreetAddress.Text)
 
     End Sub
 
     Private Sub btnRangeRecipientPostalCode_Click(sender As Object, e As EventArgs) Handles btnRangeRecipientPostalCode.Click
-        GetCellAdress(tboRecipientPostalCodeAddress, "Zelle mit PLZ auswählen")
+        GetCellAddress(tboRecipientPostalCodeAddress, "Zelle mit PLZ auswählen")
 
         ' Postal code and city share one reader that takes only the address and no target text
         ' box; the city button calls the same method.
@@ -95,14 +95,14 @@ Partial Public Class frmCheckWorksheet
     End Sub
 
     Private Sub btnRangeRecipientCity_Click(sender As Object, e As EventArgs) Handles btnRangeRecipientCity.Click
-        GetCellAdress(tboRecipientCityAddress, "Zelle mit Ort auswählen")
+        GetCellAddress(tboRecipientCityAddress, "Zelle mit Ort auswählen")
 
         GetSingleValueFromRangeForPostalCodeCity(tboRecipientCityAddress.Text)
 
     End Sub
 
     Private Sub btnRangeDeliverToName_Click(sender As Object, e As EventArgs) Handles btnRangeDeliverToName.Click
-        GetCellAdress(tboDeliverToNameAddress, "Zelle mit Leistungsempfänger auswählen")
+        GetCellAddress(tboDeliverToNameAddress, "Zelle mit Leistungsempfänger auswählen")
 
         GetSingleValueFromRange(tboDeliverToName, tboDeliverToNameAddress.Text)
 
@@ -111,7 +111,7 @@ Partial Public Class frmCheckWorksheet
     Private Sub btnRangeDeliverToStreet_Click(sender As Object, e As EventArgs) Handles btnRangeDeliverToStreet.Click
         Dim deliverToAddress As DeliveryToAddressModel
 
-        GetCellAdress(tboDeliverToStreetAddress, "Zelle mit Lieferanschrift auswählen")
+        GetCellAddress(tboDeliverToStreetAddress, "Zelle mit Lieferanschrift auswählen")
 
         ' The delivery address is read into a model and then copied to the delivery controls in
         ' one step.
@@ -121,28 +121,28 @@ Partial Public Class frmCheckWorksheet
     End Sub
 
     Private Sub btnRangeDeliverToID_Click(sender As Object, e As EventArgs) Handles btnRangeDeliverToID.Click
-        GetCellAdress(tboDeliverToIDAddress, "Zelle mit der Kennung für den Leistungsempfänger auswählen")
+        GetCellAddress(tboDeliverToIDAddress, "Zelle mit der Kennung für den Leistungsempfänger auswählen")
 
         GetSingleValueFromRange(tboDeliverToID, tboDeliverToIDAddress.Text)
 
     End Sub
 
     Private Sub btnRangeInvoiceDate_Click(sender As Object, e As EventArgs) Handles btnRangeInvoiceDate.Click
-        GetCellAdress(tboInvoiceDateAddress, "Zelle mit Rechnungsdatum auswählen")
+        GetCellAddress(tboInvoiceDateAddress, "Zelle mit Rechnungsdatum auswählen")
 
         GetSingleValueFromRange(tboInvoiceDate, tboInvoiceDateAddress.Text)
 
     End Sub
 
     Private Sub btnRangeInvoiceNumber_Click(sender As Object, e As EventArgs) Handles btnRangeInvoiceNumber.Click
-        GetCellAdress(tboInvoiceNumberAddress, "Zelle mit Rechnungsnummer auswählen")
+        GetCellAddress(tboInvoiceNumberAddress, "Zelle mit Rechnungsnummer auswählen")
 
         GetSingleValueFromRange(tboInvoiceNumber, tboInvoiceNumberAddress.Text)
 
     End Sub
 
     Private Sub btnRangeInvoiceNetValue_Click(sender As Object, e As EventArgs) Handles btnRangeInvoiceNetValue.Click
-        GetCellAdress(tboInvoiceNetValueAddress, "Einzelne Zelle mit Nettobetrag oder meherere Zellen mit Nettobeträgen auswählen")
+        GetCellAddress(tboInvoiceNetValueAddress, "Einzelne Zelle mit Nettobetrag oder meherere Zellen mit Nettobeträgen auswählen")
         ' A single cell is read as it stands. Any other selection is summed, with the commas
         ' between its areas replaced by semicolons before the address is passed on.
         If ContainsCellAddressOneCell(tboInvoiceNetValueAddress.Text) Then
@@ -154,7 +154,7 @@ Partial Public Class frmCheckWorksheet
     End Sub
 
     Private Sub btnRangeInvoiceVatValue_Click(sender As Object, e As EventArgs) Handles btnRangeInvoiceVatValue.Click
-        GetCellAdress(tboInvoiceTaxValueAddress, "Einzelne Zelle mit Mehrwertsteuerbetrag oder meherere Zellen mit Mehrwertsteuerbeträgen auswählen")
+        GetCellAddress(tboInvoiceTaxValueAddress, "Einzelne Zelle mit Mehrwertsteuerbetrag oder meherere Zellen mit Mehrwertsteuerbeträgen auswählen")
         ' The tax amount follows the same rule as the net amount: one cell is read directly,
         ' several cells are summed after replacing commas with semicolons.
         If ContainsCellAddressOneCell(tboInvoiceTaxValueAddress.Text) Then
@@ -168,14 +168,14 @@ Partial Public Class frmCheckWorksheet
     Private Sub btnRangeInvoiceTotalValue_Click(sender As Object, e As EventArgs) Handles btnRangeInvoiceTotalValue.Click
         ' The gross amount is always read from one cell; unlike the net and tax amounts, it is
         ' never summed from several cells.
-        GetCellAdress(tboInvoiceTotalValueAddress, "Zelle mit Bruttobetrag auswählen")
+        GetCellAddress(tboInvoiceTotalValueAddress, "Zelle mit Bruttobetrag auswählen")
 
         GetSingleValueFromRange(tboInvoiceTotalValue, tboInvoiceTotalValueAddress.Text)
 
     End Sub
 
     Private Sub btnRangeRecipientID_Click(sender As Object, e As EventArgs) Handles btnRangeRecipientID.Click
-        GetCellAdress(tboRecipientIDAddress, "Zelle mit Kundennummer auswählen")
+        GetCellAddress(tboRecipientIDAddress, "Zelle mit Kundennummer auswählen")
 
         GetSingleValueFromRange(tboRecipientID, tboRecipientIDAddress.Text)
 

@@ -11,7 +11,7 @@ Partial Public Class frmCheckWorksheet
 
         Dim overviewWorksheet As OverviewWorksheet
         Dim rowEInvoiceData As Object = Nothing
-        Dim headerRowRange As Object = Nothing
+        Dim headerRowValues As Object = Nothing
 
         overviewWorksheet = New OverviewWorksheet()
 
@@ -20,7 +20,7 @@ Partial Public Class frmCheckWorksheet
         Try
             With overviewWorksheet
                 If .ExistsWorksheetOverview AndAlso .ExistsListObjectEInvoices = True Then
-                    headerRowRange = .GetHeaderRowRange
+                    headerRowValues = .GetHeaderRowValues
                     ' The row is looked up by the active sheet's name, so renaming a sheet loses
                     ' its saved settings.
                     rowEInvoiceData = .GetListRowByWorksheetName(ActiveSheetName)
@@ -37,14 +37,14 @@ Partial Public Class frmCheckWorksheet
                 ' A result of 0 or less means the header is missing, and the setting is skipped.
                 ' The comparison ignores case, and any value other than XRechnung leaves the
                 ' default format selected.
-                currentColumnIndex = GetIndexOfValueInArray(headerRowRange, "Format")
+                currentColumnIndex = GetIndexOfValueInArray(headerRowValues, "Format")
                 If currentColumnIndex > 0 AndAlso rowEInvoiceData(1, currentColumnIndex) IsNot Nothing Then
                     If String.Compare(rowEInvoiceData(1, currentColumnIndex), _cXRechnung, True) = 0 Then
                         rdbXrechnung.Checked = True
                     End If
                 End If
 
-                currentColumnIndex = GetIndexOfValueInArray(headerRowRange, "Belegart")
+                currentColumnIndex = GetIndexOfValueInArray(headerRowValues, "Belegart")
                 If currentColumnIndex > 0 AndAlso rowEInvoiceData(1, currentColumnIndex) IsNot Nothing Then
                     If String.Compare(rowEInvoiceData(1, currentColumnIndex), _cGutschrift, True) = 0 Then
                         rdbCreditorNote.Checked = True
@@ -53,7 +53,7 @@ Partial Public Class frmCheckWorksheet
 
                 ' If the stored value is not an integer, TryParse fails and the client selection
                 ' stays unchanged.
-                currentColumnIndex = GetIndexOfValueInArray(headerRowRange, "Mandant")
+                currentColumnIndex = GetIndexOfValueInArray(headerRowValues, "Mandant")
                 Dim clientID As Integer
                 If currentColumnIndex > 0 AndAlso rowEInvoiceData(1, currentColumnIndex) IsNot Nothing Then
                     If Integer.TryParse(rowEInvoiceData(1, currentColumnIndex), clientID) Then
@@ -61,7 +61,7 @@ Partial Public Class frmCheckWorksheet
                     End If
                 End If
 
-                currentColumnIndex = GetIndexOfValueInArray(headerRowRange, "Bankverbindung")
+                currentColumnIndex = GetIndexOfValueInArray(headerRowValues, "Bankverbindung")
                 Dim bankID As Integer
                 If currentColumnIndex > 0 AndAlso rowEInvoiceData(1, currentColumnIndex) IsNot Nothing Then
                     If Integer.TryParse(rowEInvoiceData(1, currentColumnIndex), bankID) Then
@@ -69,7 +69,7 @@ Partial Public Class frmCheckWorksheet
                     End If
                 End If
 
-                currentColumnIndex = GetIndexOfValueInArray(headerRowRange, "Zahlungsart")
+                currentColumnIndex = GetIndexOfValueInArray(headerRowValues, "Zahlungsart")
                 If currentColumnIndex > 0 AndAlso rowEInvoiceData(1, currentColumnIndex) IsNot Nothing Then
                     If String.Compare(rowEInvoiceData(1, currentColumnIndex), _cLastschrift, True) = 0 Then
                         rdbPaymentDirectDebit.Checked = True
@@ -77,20 +77,20 @@ Partial Public Class frmCheckWorksheet
                 End If
 
                 ' ToString is needed because Excel may hand back a number rather than text.
-                currentColumnIndex = GetIndexOfValueInArray(headerRowRange, "Steuersatz1")
+                currentColumnIndex = GetIndexOfValueInArray(headerRowValues, "Steuersatz1")
                 If currentColumnIndex > 0 AndAlso rowEInvoiceData(1, currentColumnIndex) IsNot Nothing Then
                     tboTaxPercent1.Text = rowEInvoiceData(1, currentColumnIndex).ToString
                     FormatTextboxWithPercent(tboTaxPercent1)
                 End If
                 ' Each extra rate raises the rate count. Rate 3 is read last, so the count ends at
                 ' the highest rate present. If only rate 3 is stored, the count is still 3.
-                currentColumnIndex = GetIndexOfValueInArray(headerRowRange, "Steuersatz2")
+                currentColumnIndex = GetIndexOfValueInArray(headerRowValues, "Steuersatz2")
                 If currentColumnIndex > 0 AndAlso rowEInvoiceData(1, currentColumnIndex) IsNot Nothing Then
                     nudCountTaxPercentages.Value = 2
                     tboTaxPercent2.Text = rowEInvoiceData(1, currentColumnIndex).ToString
                     FormatTextboxWithPercent(tboTaxPercent2)
                 End If
-                currentColumnIndex = GetIndexOfValueInArray(headerRowRange, "Steuersatz3")
+                currentColumnIndex = GetIndexOfValueInArray(headerRowValues, "Steuersatz3")
                 If currentColumnIndex > 0 AndAlso rowEInvoiceData(1, currentColumnIndex) IsNot Nothing Then
                     nudCountTaxPercentages.Value = 3
                     tboTaxPercent3.Text = rowEInvoiceData(1, currentColumnIndex).ToString

@@ -10,7 +10,7 @@ Partial Public Class frmCheckWorksheet
     ''' on the later rows is never written, because ConvertPropertiesToArray ignores it when
     ''' IsFirstProperty is False. Nothing in gives Nothing out.
     ''' </summary>
-    Private Function GetValuesAllowanceCharges(ALlowanceChargeData As List(Of ZugferdAllowanceChargeModel))
+    Private Function GetValuesAllowanceCharges(AllowanceChargeData As List(Of ZugferdAllowanceChargeModel))
 
         Dim Properties As New List(Of PropertyModel)
         Dim i As Integer
@@ -19,8 +19,8 @@ Partial Public Class frmCheckWorksheet
         Dim CountAbschlag As Integer = 0
         Dim CountZuschlag As Integer = 0
 
-        If ALlowanceChargeData IsNot Nothing Then
-            For Each AllowanceCharge As ZugferdAllowanceChargeModel In ALlowanceChargeData
+        If AllowanceChargeData IsNot Nothing Then
+            For Each AllowanceCharge As ZugferdAllowanceChargeModel In AllowanceChargeData
                 If AllowanceCharge.IsSurcharge Then
                     BezeichnungText = "Zuschlag"
                     CountZuschlag += 1

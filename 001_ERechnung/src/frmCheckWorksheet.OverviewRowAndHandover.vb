@@ -28,40 +28,40 @@ Partial Public Class frmCheckWorksheet
     ''' </summary>
     Private Sub AssignPositionColumns(ColumnAssignments As String)
         If (Not String.IsNullOrEmpty(ColumnAssignments)) Then
-            Dim t() As String = ColumnAssignments.Split(";"c)
-            If (t.Length >= 4) Then
-                Me.nudPositionNumber.Value = Convert.ToInt32(t(0))
-                Me.nudProductDescription.Value = Convert.ToInt32(t(1))
-                Me.nudProductNumber.Value = Convert.ToInt32(t(2))
-                Me.nudCount.Value = Convert.ToInt32(t(3))
+            Dim columnNumbers() As String = ColumnAssignments.Split(";"c)
+            If (columnNumbers.Length >= 4) Then
+                Me.nudPositionNumber.Value = Convert.ToInt32(columnNumbers(0))
+                Me.nudProductDescription.Value = Convert.ToInt32(columnNumbers(1))
+                Me.nudProductNumber.Value = Convert.ToInt32(columnNumbers(2))
+                Me.nudCount.Value = Convert.ToInt32(columnNumbers(3))
                 Dim nextIndex As Integer
                 ' Eight entries hold the four leading columns plus unit price, position value, tax
                 ' percent and tax number. Eleven entries also hold list price, discount value and
                 ' discount percent at indices 4 to 6, which moves the last four entries back by
                 ' three.
-                If (8 = t.Length) Then
+                If (8 = columnNumbers.Length) Then
                     nextIndex = 4
-                ElseIf (11 = t.Length) Then
-                    Me.nudListPrice.Value = Convert.ToInt32(t(4))
-                    Me.nudDiscountValue.Value = Convert.ToInt32(t(5))
-                    Me.nudDiscountPercent.Value = Convert.ToInt32(t(6))
+                ElseIf (11 = columnNumbers.Length) Then
+                    Me.nudListPrice.Value = Convert.ToInt32(columnNumbers(4))
+                    Me.nudDiscountValue.Value = Convert.ToInt32(columnNumbers(5))
+                    Me.nudDiscountPercent.Value = Convert.ToInt32(columnNumbers(6))
                     nextIndex = 7
                 End If
-                Me.nudUnitPrice.Value = Convert.ToInt32(t(nextIndex))
-                Me.nudPositionValue.Value = Convert.ToInt32(t(nextIndex + 1))
-                Me.nudTaxPercentage.Value = Convert.ToInt32(t(nextIndex + 2))
-                Me.nudTaxNumber.Value = Convert.ToInt32(t(nextIndex + 3))
+                Me.nudUnitPrice.Value = Convert.ToInt32(columnNumbers(nextIndex))
+                Me.nudPositionValue.Value = Convert.ToInt32(columnNumbers(nextIndex + 1))
+                Me.nudTaxPercentage.Value = Convert.ToInt32(columnNumbers(nextIndex + 2))
+                Me.nudTaxNumber.Value = Convert.ToInt32(columnNumbers(nextIndex + 3))
             End If
         End If
     End Sub
 
     Private Sub WriteCellValuesOverviewWorksheet()
-        Dim om As OverviewWorksheet
+        Dim overviewWorksheet As OverviewWorksheet
         Dim objRowFields As Object = Nothing
-        om = New OverviewWorksheet
+        overviewWorksheet = New OverviewWorksheet
 
         Try
-            With om
+            With overviewWorksheet
                 Dim pos As Integer
                 ' The overview sheet and its list are set up before the lookup, which reads that
                 ' list.
@@ -270,7 +270,7 @@ Partial Public Class frmCheckWorksheet
             .AllowanceChargeData = Me._AllowanceChargeData
             .Directory = Me._Directory
             .FilenamePattern = Me._FilenamePattern
-            .ActiveSheeetName = Me._ActiveSheetName
+            .ActiveSheetName = Me._ActiveSheetName
             .IsDemoversion = Me._IsDemoversion
             .ValuesControlWorksheet = Me._ValuesControlWorksheet
             .ShowDialog()
@@ -478,7 +478,7 @@ Partial Public Class frmCheckWorksheet
         End If
     End Sub
 
-    Private Sub ValidateSingleCellAdress(ByRef tbo As TextBox, e As CancelEventArgs)
+    Private Sub ValidateSingleCellAddress(ByRef tbo As TextBox, e As CancelEventArgs)
         Dim reg As Regex
         Dim result As Match
         If (0 < tbo.TextLength) Then

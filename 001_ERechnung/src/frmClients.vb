@@ -18,7 +18,7 @@ Public Class frmClients
     ''' Order matters. The database must exist before its version is checked, and must be current
     ''' before the client list is read.
     ''' </summary>
-    Private Sub frmMandant_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmClients_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         _ApplicationName = GetApplicationName()
         ' Zuerst kontrollieren, ob die Access-Datei zur Speicherung der Mandanten existiert
         If ExistsAccessDatabase() Then
@@ -42,7 +42,7 @@ Public Class frmClients
     ''' Ctrl+U runs the version 2 and 3 updates and records version 3. On the next load the stored
     ''' version is not 4, so all updates, including version 4, run again.
     ''' </summary>
-    Private Sub frmMandant_KeyPress(sender As Object, e As KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub frmClients_KeyPress(sender As Object, e As KeyPressEventArgs) Handles MyBase.KeyPress
         ' Zurücksetzen der Datenbank auf Version 3
         If e.KeyChar = ChrW(21) Then
             If UpdateDatabaseV2() AndAlso UpdateDatabaseV3() Then

@@ -42,7 +42,7 @@ Public Class frmCreateDocument
     ''' </summary>
     Public Property Directory As String
     Public Property FilenamePattern As String
-    Public Property ActiveSheeetName As String
+    Public Property ActiveSheetName As String
     Public Property IsDemoversion As Boolean
     ''' <summary>
     ''' The Count x 3 grid of category, property and value from
@@ -174,7 +174,7 @@ Public Class frmCreateDocument
 
             ' InvoiceWorksheet exports the active sheet, which writing the overview may have
             ' changed, so the checked sheet is activated first.
-            Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(ActiveSheeetName).Activate()
+            Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(ActiveSheetName).Activate()
             Dim invoiceWorksheet As New InvoiceWorksheet
             invoiceWorksheet.SaveWorksheetAsPdf(filenamePdfTemp)
 
@@ -242,7 +242,7 @@ Public Class frmCreateDocument
     ''' checked sheet is the active one again afterwards.
     ''' </summary>
     Private Sub WriteControlWorksheet()
-        Dim worksheetName As String = ActiveSheeetName & _cSuffixControlWorksheet
+        Dim worksheetName As String = ActiveSheetName & _cSuffixControlWorksheet
         Try
             Dim objControlWorksheet As New ControlWorksheet
             If objControlWorksheet.ExistsWorksheet(worksheetName) Then
@@ -254,7 +254,7 @@ Public Class frmCreateDocument
             objControlWorksheet.WriteValues(ValuesControlWorksheet, "A2", ValuesControlWorksheet.GetLength(0), ValuesControlWorksheet.GetLength(1))
             objControlWorksheet.FormatCaptionsBold()
             objControlWorksheet.AutofitColumns()
-            Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(ActiveSheeetName).Activate()
+            Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(ActiveSheetName).Activate()
         Catch ex As Exception
             MessageBox.Show(ex.Message, _ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -267,21 +267,21 @@ Public Class frmCreateDocument
     ''' directory and file name pattern is added.
     ''' </summary>
     Private Sub WriteOverviewWorksheet()
-        Dim om As New OverviewWorksheet
+        Dim overviewWorksheet As New OverviewWorksheet
         Try
-            With om
+            With overviewWorksheet
                 .DefineWorksheetOverview()
                 .DefineListObjectEInvoices()
-                Dim pos As Integer = .GetListRowIndexByWorksheetName(ActiveSheeetName)
+                Dim pos As Integer = .GetListRowIndexByWorksheetName(ActiveSheetName)
                 Dim values As Object = Nothing
                 If pos > 0 Then
-                    values = .GetListRowByWorksheetName(ActiveSheeetName)
+                    values = .GetListRowByWorksheetName(ActiveSheetName)
                 End If
                 ' A list just created holds one empty row at index 1, which GetListRowByWorksheetName
                 ' does not find.
                 If values Is Nothing Then
                     values = New Object(0, _cCountColumnsOverview - 1) {}
-                    values(0, 0) = ActiveSheeetName
+                    values(0, 0) = ActiveSheetName
                 End If
                 ' Range values are 1-based, the new row 0-based.
                 Dim row As Integer = values.GetLowerBound(0)

@@ -193,9 +193,9 @@ Namespace Microsoft.Office.Interop.Excel
             Get
                 Dim rowStep As Integer = If(Direction = XlDirection.xlDown, 1, 0)
                 Dim columnStep As Integer = If(Direction = XlDirection.xlToRight, 1, 0)
-                Dim lastUsed As IXLRange = Sheet.RangeUsed()
-                Dim lastRow As Integer = If(lastUsed Is Nothing, 0, lastUsed.RangeAddress.LastAddress.RowNumber)
-                Dim lastColumn As Integer = If(lastUsed Is Nothing, 0, lastUsed.RangeAddress.LastAddress.ColumnNumber)
+                Dim used As IXLRange = Sheet.RangeUsed()
+                Dim lastRow As Integer = If(used Is Nothing, 0, used.RangeAddress.LastAddress.RowNumber)
+                Dim lastColumn As Integer = If(used Is Nothing, 0, used.RangeAddress.LastAddress.ColumnNumber)
                 Dim row As Integer = _Areas(0).FirstRow
                 Dim column As Integer = _Areas(0).FirstColumn
                 Dim filled = Function(r As Integer, c As Integer) Not Sheet.Cell(r, c).IsEmpty(XLCellsUsedOptions.Contents)

@@ -55,8 +55,8 @@ Namespace Microsoft.Office.Interop.Excel
                             Dim cell As New Range(Sheet, New CellArea(row, column, row, column))
                             Dim text As String = CStr(cell.Text)
                             If text.Length > 0 Then
-                                Dim style As IXLFont = Sheet.Sheet.Cell(row, column).Style.Font
-                                Dim font As New PdfSharp.Drawing.XFont(_cFontFamily, style.FontSize * scale, If(style.Bold, PdfSharp.Drawing.XFontStyleEx.Bold, PdfSharp.Drawing.XFontStyleEx.Regular))
+                                Dim cellFont As IXLFont = Sheet.Sheet.Cell(row, column).Style.Font
+                                Dim font As New PdfSharp.Drawing.XFont(_cFontFamily, cellFont.FontSize * scale, If(cellFont.Bold, PdfSharp.Drawing.XFontStyleEx.Bold, PdfSharp.Drawing.XFontStyleEx.Regular))
                                 Dim value As Object = cell.Value
                                 Dim alignment As PdfSharp.Drawing.XStringFormat = If(TypeOf value Is Double OrElse TypeOf value Is Date, PdfSharp.Drawing.XStringFormats.CenterRight, PdfSharp.Drawing.XStringFormats.CenterLeft)
                                 Dim box As New PdfSharp.Drawing.XRect(left + 2, top, Math.Max(width - 4, 1), height)
