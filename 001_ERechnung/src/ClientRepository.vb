@@ -17,7 +17,6 @@ Public Class ClientRepository
     End Property
 
     Public Sub New()
-        Dim AppName = GetApplicationName()
         ' The connection string is fixed once per instance; every method opens a new connection
         ' from it.
         _ConnectionString = GetConnectionStringAccess()

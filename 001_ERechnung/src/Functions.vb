@@ -41,18 +41,12 @@ Public Class Functions
     Private Const _cEmailAddressSelvevik As String = "info@software-support.example"
 
     Public Shared Function AskUser(Question As String) As DialogResult
-        Dim Result As DialogResult
         ' Button2 makes No the default, so pressing Enter does not confirm.
-        Result = MessageBox.Show(Question, _cApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
-
-        Return Result
+        Return MessageBox.Show(Question, _cApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
     End Function
 
     Public Shared Function AskUserYesNoCancel(Question As String) As DialogResult
-        Dim Result As DialogResult
-        Result = MessageBox.Show(Question, _cApplicationName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
-
-        Return Result
+        Return MessageBox.Show(Question, _cApplicationName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
     End Function
 
     Public Shared Function GetApplicationName() As String
@@ -156,17 +150,11 @@ Public Class Functions
     End Function
 
     Public Shared Function GetVersionOfAssembly() As String
-        Dim Version As String
-
-        Version = Assembly.GetExecutingAssembly.GetName.Version.ToString
-
-        Return Version
+        Return Assembly.GetExecutingAssembly.GetName.Version.ToString
     End Function
 
     Public Shared Function GetFolderOfFile(Filename As String) As String
-        Dim FullFileName = New FileInfo(Filename)
-
-        Return FullFileName.DirectoryName
+        Return New FileInfo(Filename).DirectoryName
     End Function
 
     Public Shared Function GetRegKeyAccessDatabase() As String
@@ -540,18 +528,12 @@ Public Class Functions
     End Function
 
     Public Shared Function GetFileNameWithoutDirectory(Filename As String) As String
-        Dim fi As FileInfo
-
-        fi = New FileInfo(Filename)
-        Return fi.Name
+        Return New FileInfo(Filename).Name
     End Function
 
     Public Shared Function GetWorkingAreaHeight() As Integer
-        Dim WorkingAreaHeight As Integer
-
         ' Höhe ohne die Taskleiste
-        WorkingAreaHeight = My.Computer.Screen.WorkingArea.Height
-        Return WorkingAreaHeight
+        Return My.Computer.Screen.WorkingArea.Height
 
     End Function
 
@@ -604,26 +586,17 @@ Public Class Functions
     End Function
 
     Public Shared Function GetFormattedNumberString(FieldValue As Decimal) As String
-        Dim FieldValueString As String = String.Empty
-
         ' The en-US culture fixes the decimal point as "." whatever the user's culture, and the
         ' format has no grouping, so 1234.5 gives "1234.50".
-        FieldValueString = FieldValue.ToString("0.00", CultureInfo.CreateSpecificCulture("en-US"))
-
-        Return FieldValueString
+        Return FieldValue.ToString("0.00", CultureInfo.CreateSpecificCulture("en-US"))
     End Function
 
     Public Shared Function GetFormattedCountString(FieldValue As Decimal) As String
-        Dim FieldValueString As String = String.Empty
-
         ' Four decimal places, so 2.5 gives "2.5000".
-        FieldValueString = FieldValue.ToString("0.0000", CultureInfo.CreateSpecificCulture("en-US"))
-
-        Return FieldValueString
+        Return FieldValue.ToString("0.0000", CultureInfo.CreateSpecificCulture("en-US"))
     End Function
 
     Public Shared Function GetFormattedPercentString(FieldValue As Decimal) As String
-        Dim FieldValueString As String = String.Empty
         Dim FieldValuePercent As Decimal
 
         ' Values above 1 count as percents already, and values up to and including 1 count as
@@ -634,9 +607,7 @@ Public Class Functions
             FieldValuePercent = FieldValue * 100
         End If
 
-        FieldValueString = FieldValuePercent.ToString("0.00", CultureInfo.CreateSpecificCulture("en-US"))
-
-        Return FieldValueString
+        Return FieldValuePercent.ToString("0.00", CultureInfo.CreateSpecificCulture("en-US"))
     End Function
 
     Public Shared Function GetTaxRateNotAsPercent(taxPercent As Decimal) As Decimal
@@ -653,7 +624,6 @@ Public Class Functions
         ' A new list is built on every call. Greece is listed as both EL and GR, and XI stands for
         ' Northern Ireland instead of GB. Switzerland and Norway are not included.
         Dim CountryCodes As List(Of String)
-        Dim CountryCode As String
 
         ' https://www.bzst.de/DE/Unternehmen/Umsatzsteuer/Unternehmerdatenbankabfrage/unternehmerdatenbankabfrage_node.html
         ' ☻	Bulgarien (BG)

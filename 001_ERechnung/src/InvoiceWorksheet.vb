@@ -26,7 +26,6 @@ Public Class InvoiceWorksheet
     ''' <returns>List(Of RangeValueModel)</returns>
     Public Function GetValuesFromNamedRanges() As List(Of RangeValueModel)
         Dim _rangeValueList As New List(Of RangeValueModel)
-        Dim _address As String = String.Empty
         For Each _name As Microsoft.Office.Interop.Excel.Name In _wsh.Names
             ' RefersToLocal is in the user's Excel language, so the match is against the German
             ' #REF! text. Names with a broken reference are skipped because RefersToRange would
@@ -35,8 +34,6 @@ Public Class InvoiceWorksheet
 
                 Dim _range As Microsoft.Office.Interop.Excel.Range = _name.RefersToRange
 
-                Dim _column As String = _range.Column
-                Dim _row As String = _range.Row
                 Dim _namedRange As String = GetNamedRangeNameWithoutWorksheet(_name.NameLocal)
                 Dim _rangeValueModel As RangeValueModel = New RangeValueModel
 

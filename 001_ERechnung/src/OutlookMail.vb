@@ -38,7 +38,7 @@ Public Class OutlookMail
 
         If _outlookApp Is Nothing Then
             Try
-                _outlookApp = (CType(New Application(), Application))
+                _outlookApp = New Application()
             Catch ex As Exception
                 'Nothing to do
             End Try

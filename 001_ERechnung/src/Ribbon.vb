@@ -33,9 +33,7 @@ Public Class Ribbon
     ''' </summary>
     Public Function GetCustomUI(ribbonID As String) As String Implements IRibbonExtensibility.GetCustomUI
 
-        Dim strText As String = String.Empty
-        strText = GetResourceText("E_Rechnung.Ribbon.xml")
-        Return strText
+        Return GetResourceText("E_Rechnung.Ribbon.xml")
 
     End Function
 

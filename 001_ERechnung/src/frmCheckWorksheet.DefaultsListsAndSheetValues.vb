@@ -177,9 +177,7 @@ Partial Public Class frmCheckWorksheet
 
         ' Only the first tax rate is filled here. Rates 2 and 3 are filled when the count is
         ' raised.
-        Dim tax1 As String = GetTaxPercentagebyName("MwSt_Satz1")
-
-        tboTaxPercent1.Text = tax1
+        tboTaxPercent1.Text = GetTaxPercentagebyName("MwSt_Satz1")
 
         GetCurrentTaxPercentages()
 
@@ -272,8 +270,6 @@ Partial Public Class frmCheckWorksheet
 
     Private Function GetTaxPercentagebyName(Name As String) As String
 
-        Dim Value As String = String.Empty
-
         Dim invWs As InvoiceWorksheet = New InvoiceWorksheet
 
         Dim constantValue As String = invWs.GetConstantValueByExcelName(Name)
@@ -335,8 +331,6 @@ Partial Public Class frmCheckWorksheet
 
             ClientList = ClientRepository.GetAllClients()
 
-            Dim Number As Integer? = ClientList?.Count
-
         Catch ex As Exception
 
             MessageBox.Show(ex.Message, _ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -393,8 +387,6 @@ Partial Public Class frmCheckWorksheet
 
             BankAccountsList = BankAccountRepository.GetBankAccountsByClientId(ClientId)
 
-            Dim Number As Integer? = BankAccountsList?.Count
-
         Catch ex As Exception
 
             MessageBox.Show(ex.Message, _ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -449,8 +441,7 @@ Partial Public Class frmCheckWorksheet
 
     Private Function GetDefaultUnitcode() As List(Of ZugferdUnitCodeModel)
 
-        Dim UnitCodelist As List(Of ZugferdUnitCodeModel) = New List(Of ZugferdUnitCodeModel) From {New ZugferdUnitCodeModel With {.Id = 1, .Name = "Anzahl", .Code = "C62"}}
-        Return UnitCodelist
+        Return New List(Of ZugferdUnitCodeModel) From {New ZugferdUnitCodeModel With {.Id = 1, .Name = "Anzahl", .Code = "C62"}}
 
     End Function
 

@@ -22,7 +22,7 @@ Partial Public Class frmCheckWorksheet
          If (valuesRead IsNot Nothing) Then
             ' Each position is taken to occupy one row.
             tboCountRowsPerPosition.Text = "1"
-            Dim countColumns As Integer = Integer.Parse(valuesRead.GetLength(1))
+            Dim countColumns As Integer = valuesRead.GetLength(1)
             tboCountColumns.Text = countColumns.ToString()
             ' The maximums must be raised before the loop below assigns column numbers, because
             ' NumericUpDown throws when Value is set above Maximum. Lowering a maximum also pulls

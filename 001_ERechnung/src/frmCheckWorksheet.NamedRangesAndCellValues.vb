@@ -354,7 +354,7 @@ Partial Public Class frmCheckWorksheet
             If String.IsNullOrEmpty(DueDate) And Date.TryParse(InvoiceDateAsString, InvoiceDate) Then
                 PaymentDays = Functions.MaxIntegerInText(PaymentTerm)
                 If InvoiceDate > Date.MinValue Then
-                    DueDate = InvoiceDate.AddDays(Integer.Parse(PaymentDays)).ToShortDateString
+                    DueDate = InvoiceDate.AddDays(PaymentDays).ToShortDateString
                 End If
             End If
         End If
@@ -368,7 +368,7 @@ Partial Public Class frmCheckWorksheet
     ''' </summary>
     Private Function ContainsCellAddressOneCell(CellAddress As String) As Boolean
         Dim OneCell As Boolean
-        If CellAddress.IndexOf(Convert.ToChar(";")) < 0 And CellAddress.IndexOf(Convert.ToChar(":")) < 0 And CellAddress.IndexOf(Convert.ToChar(",")) < 0 Then
+        If CellAddress.IndexOf(";"c) < 0 And CellAddress.IndexOf(":"c) < 0 And CellAddress.IndexOf(","c) < 0 Then
             OneCell = True
         End If
         Return OneCell
@@ -430,7 +430,7 @@ Partial Public Class frmCheckWorksheet
         If String.IsNullOrEmpty(DeliverToAddress) Then
             Return Nothing
         Else
-            Dim SingleSegments() As String = DeliverToAddress.Split(Convert.ToChar(","))
+            Dim SingleSegments() As String = DeliverToAddress.Split(","c)
             Dim DeliveryToAddress As New DeliveryToAddressModel
             Dim Segment As String
             Dim PostalCode As String
@@ -498,8 +498,7 @@ Partial Public Class frmCheckWorksheet
             tboRecipientPostalCode.Text = recipient.PostalCode
             tboRecipientCity.Text = recipient.City
             If String.IsNullOrEmpty(recipient.CountryID) Then
-                Dim CountryID As String = Functions.GetCountryID(recipient.Country, tboRecipientVatID.Text)
-                tboRecipientCountryID.Text = CountryID
+                tboRecipientCountryID.Text = Functions.GetCountryID(recipient.Country, tboRecipientVatID.Text)
             Else
                 tboRecipientCountryID.Text = recipient.CountryID
             End If

@@ -174,7 +174,6 @@ Partial Public Class frmCheckWorksheet
     ''' rows.
     ''' </summary>
     Private Function GetInvoicePositionColumnAssignments() As String
-        Dim result As String = String.Empty
         Dim parts As List(Of String)
         parts = New List(Of String)
         parts.Add(Me.nudPositionNumber.Value.ToString)
@@ -189,9 +188,7 @@ Partial Public Class frmCheckWorksheet
         parts.Add(Me.nudTaxPercentage.Value.ToString)
         parts.Add(Me.nudTaxNumber.Value.ToString)
 
-        result = String.Join(";", parts)
-
-        Return result
+        Return String.Join(";", parts)
     End Function
 
     Private Sub PrepareControlWorksheet()
@@ -240,7 +237,6 @@ Partial Public Class frmCheckWorksheet
         Dim docData As ZugferdDocumentModel
 
         sFrmCreateDocument = New frmCreateDocument
-        docData = New ZugferdDocumentModel
         docData = CType(Me.GetDocumentData(), ZugferdDocumentModel)
         ' Empfaenger
         Dim recipientData As ZugferdRecipientDataModel
@@ -369,23 +365,18 @@ Partial Public Class frmCheckWorksheet
     End Function
 
     Private Function GetFormattedNumberString(FieldValue As Decimal) As String
-        Dim result As String = String.Empty
         ' The en-US culture forces a period as decimal separator whatever the user's culture is,
         ' and "0.00" gives no grouping. For example, 1234.5 becomes "1234.50".
-        result = FieldValue.ToString("0.00", Globalization.CultureInfo.CreateSpecificCulture("en-US"))
-        Return result
+        Return FieldValue.ToString("0.00", Globalization.CultureInfo.CreateSpecificCulture("en-US"))
     End Function
 
     Private Function GetFormattedCountString(FieldValue As Decimal) As String
-        Dim result As String = String.Empty
         ' Quantities carry four decimal places, e.g. 2.5 becomes "2.5000".
-        result = FieldValue.ToString("0.0000", Globalization.CultureInfo.CreateSpecificCulture("en-US"))
-        Return result
+        Return FieldValue.ToString("0.0000", Globalization.CultureInfo.CreateSpecificCulture("en-US"))
     End Function
 
     Private Function GetFormattedPercentString(FieldValue As Decimal) As String
         Dim p As Decimal
-        Dim result As String = String.Empty
         ' Values above 1 are taken as percentages and values up to 1 as fractions. Both 19 and
         ' 0.19 give "19.00", and exactly 1 gives "100.00".
         If (FieldValue > 1) Then
@@ -393,8 +384,7 @@ Partial Public Class frmCheckWorksheet
         Else
             p = FieldValue * 100
         End If
-        result = p.ToString("0.00", Globalization.CultureInfo.CreateSpecificCulture("en-US"))
-        Return result
+        Return p.ToString("0.00", Globalization.CultureInfo.CreateSpecificCulture("en-US"))
     End Function
 
     Private Sub ValidateTextboxOnDate(ByVal tbo As TextBox, ByVal e As CancelEventArgs, Mandatory As Boolean)

@@ -231,12 +231,10 @@ Public Class frmClients
     ''' GetAllClients returns Nothing and the list is cleared.
     ''' </summary>
     Public Sub FillListboxClients()
-        Dim MyListBox As ListBox
         Dim colClients As List(Of ClientModel) = GetAllClients()
-        MyListBox = lboClients
-        MyListBox.DisplayMember = "ClientName"
-        MyListBox.ValueMember = "Id"
-        MyListBox.DataSource = colClients
+        lboClients.DisplayMember = "ClientName"
+        lboClients.ValueMember = "Id"
+        lboClients.DataSource = colClients
     End Sub
 
     Private Function GetAllClients() As List(Of ClientModel)
@@ -252,8 +250,7 @@ Public Class frmClients
                 EnablingButtons(False)
             End If
         Catch ex As Exception
-            Dim Excp As Exception = ex
-            MessageBox.Show(Excp.Message, _ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show(ex.Message, _ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
         Return colClients
     End Function
@@ -329,8 +326,7 @@ Public Class frmClients
         Try
             boolDeleteClientID = ClientRepository.DeleteClientById(ClientID)
         Catch ex As Exception
-            Dim Excp As Exception = ex
-            MessageBox.Show(Excp.Message, _ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show(ex.Message, _ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
         Return boolDeleteClientID
     End Function
@@ -360,14 +356,13 @@ Public Class frmClients
             UpdateDatabase = ClientRepository.AddColumnsV2()
         Catch ex As Exception
             Dim ExcpMessage As String
-            Dim Excp As Exception = ex
             ' This HResult is treated as the version's columns already being present. The step
             ' then counts as done and only a notice is shown.
-            If Excp.HResult = &H80040E21 Then
+            If ex.HResult = &H80040E21 Then
                 ExcpMessage = $"Die Felder der Datenbankversion {_cDatabaseVersion2} sind vorhanden."
             Else
                 UpdateDatabase = False
-                ExcpMessage = Excp.Message
+                ExcpMessage = ex.Message
             End If
             MessageBox.Show(ExcpMessage, _ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -386,12 +381,11 @@ Public Class frmClients
             End If
         Catch ex As Exception
             Dim ExcpMessage As String
-            Dim Excp As Exception = ex
-            If Excp.HResult = &H80040E21 Then
+            If ex.HResult = &H80040E21 Then
                 ExcpMessage = $"Die Felder der Datenbankversion {_cDatabaseVersion3} sind vorhanden."
             Else
                 UpdateDatabase = False
-                ExcpMessage = Excp.Message
+                ExcpMessage = ex.Message
             End If
             MessageBox.Show(ExcpMessage, _ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -405,12 +399,11 @@ Public Class frmClients
             UpdateDatabase = ClientRepository.AddColumnsV4()
         Catch ex As Exception
             Dim ExcpMessage As String
-            Dim Excp As Exception = ex
-            If Excp.HResult = &H80040E21 Then
+            If ex.HResult = &H80040E21 Then
                 ExcpMessage = $"Die Felder der Datenbankversion {_cDatabaseVersion4} sind vorhanden."
             Else
                 UpdateDatabase = False
-                ExcpMessage = Excp.Message
+                ExcpMessage = ex.Message
             End If
             MessageBox.Show(ExcpMessage, _ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
