@@ -183,9 +183,9 @@ Public Class PrepareEInvoice
         ' Any document type other than Invoice or CreditorNote yields 0, the same as an invoice.
         Select Case _ZugferdDocument.DocumentType
             Case Enums.enDocumentType.Invoice
-                retVal = 0
+                retVal = Enums.enZugferdDocumentType.Invoice
             Case Enums.enDocumentType.CreditorNote
-                retVal = 1
+                retVal = Enums.enZugferdDocumentType.Credit
         End Select
 
         Return retVal
@@ -413,12 +413,9 @@ Public Class PrepareEInvoice
     End Function
 
     Private Function GetTaxGroupsFromInvoicePositions() As List(Of Decimal)
-        Dim retVal As New List(Of Decimal)
         ' Yields each distinct position rate once, in order of first appearance. Allowance/charge
         ' rates that no position uses get no tax entry.
-        Dim allTaxRates = _InvoicePositionValues.GroupBy(Function(ip) ip.TaxPercent).Select(Function(g) g.Key).ToList()
-
-        Return allTaxRates
+        Return _InvoicePositionValues.GroupBy(Function(ip) ip.TaxPercent).Select(Function(g) g.Key).ToList()
     End Function
 
     Private Function GetTaxBasisAmount(TaxPercent As Decimal) As Decimal
@@ -440,7 +437,7 @@ Public Class PrepareEInvoice
 
     Private Function GetInvoicePositions() As List(Of InvoicePositionModel)
         Dim retVal As List(Of InvoicePositionModel) = New List(Of InvoicePositionModel)
-        Dim invoicePos As InvoicePositionModel = New InvoicePositionModel
+        Dim invoicePos As InvoicePositionModel
         Dim counter As Integer
 
         For Each pos In _InvoicePositionValues
@@ -489,7 +486,7 @@ Public Class PrepareEInvoice
 
     Private Function GetAllowanceCharges() As List(Of FacturX.AllowanceChargeModel)
         Dim retVal As List(Of FacturX.AllowanceChargeModel) = New List(Of FacturX.AllowanceChargeModel)
-        Dim allowanceCharge As FacturX.AllowanceChargeModel = New FacturX.AllowanceChargeModel
+        Dim allowanceCharge As FacturX.AllowanceChargeModel
         Dim counter As Integer
 
         For Each ac In _AllowanceChargeValues
