@@ -116,7 +116,7 @@ Public Class ControlWorksheet
         End If
     End Sub
 
-    Public Sub WriteValues2(ByVal Values As Object, ByVal FirstRow As Integer, ByVal FirstColumn As Integer, ByVal CountRows As Integer, ByVal CountColumns As Integer)
+    Public Sub WriteValuesAtRowColumn(ByVal Values As Object, ByVal FirstRow As Integer, ByVal FirstColumn As Integer, ByVal CountRows As Integer, ByVal CountColumns As Integer)
         If _excWsh IsNot Nothing Then
             ' Row and column are 1-based, so Cells(2, 3) is C2.
             _excWsh.Cells(FirstRow, FirstColumn).Resize(CountRows, CountColumns).Value = Values

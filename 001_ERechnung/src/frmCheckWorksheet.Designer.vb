@@ -10,7 +10,7 @@ Partial Class frmCheckWorksheet
         Me.gboFormatInvoice = New System.Windows.Forms.GroupBox
         Me.rdbXrechnung = New System.Windows.Forms.RadioButton
         Me.rdbZugferd = New System.Windows.Forms.RadioButton
-        Me.gboDocumerntType = New System.Windows.Forms.GroupBox
+        Me.gboDocumentType = New System.Windows.Forms.GroupBox
         Me.rdbCreditorNote = New System.Windows.Forms.RadioButton
         Me.rdbInvoice = New System.Windows.Forms.RadioButton
         Me.gboMandant = New System.Windows.Forms.GroupBox
@@ -130,7 +130,7 @@ Partial Class frmCheckWorksheet
         Me.tboInvoicePaymentReferenceAddress = New System.Windows.Forms.TextBox
         Me.btnRangeInvoicePaymentReference = New System.Windows.Forms.Button
         Me.tboInvoicePaymentReference = New System.Windows.Forms.TextBox
-        Me.lbInvoicePaymentReference = New System.Windows.Forms.Label
+        Me.lblInvoicePaymentReference = New System.Windows.Forms.Label
         Me.tboInvoiceOrderNumberAddress = New System.Windows.Forms.TextBox
         Me.btnRangeInvoiceOrderNumber = New System.Windows.Forms.Button
         Me.tboInvoiceOrderNumber = New System.Windows.Forms.TextBox
@@ -207,11 +207,11 @@ Partial Class frmCheckWorksheet
         Me.tboInvoiceTotalValueAddress = New System.Windows.Forms.TextBox
         Me.btnRangeInvoiceTotalValue = New System.Windows.Forms.Button
         Me.tboInvoiceTotalValue = New System.Windows.Forms.TextBox
-        Me.InvoiceTotalValue = New System.Windows.Forms.Label
+        Me.lblInvoiceTotalValue = New System.Windows.Forms.Label
         Me.tboInvoiceTaxValueAddress = New System.Windows.Forms.TextBox
         Me.btnRangeInvoiceVatValue = New System.Windows.Forms.Button
         Me.tboInvoiceTaxValue = New System.Windows.Forms.TextBox
-        Me.InvoiceTaxValue = New System.Windows.Forms.Label
+        Me.lblInvoiceTaxValue = New System.Windows.Forms.Label
         Me.tboInvoiceNetValueAddress = New System.Windows.Forms.TextBox
         Me.btnRangeInvoiceNetValue = New System.Windows.Forms.Button
         Me.tboInvoiceNetValue = New System.Windows.Forms.TextBox
@@ -300,7 +300,7 @@ Partial Class frmCheckWorksheet
         Me.lblCountTaxPercentages = New System.Windows.Forms.Label
         Me.ttCheckWorksheet = New System.Windows.Forms.ToolTip(Me.components)
         Me.gboFormatInvoice.SuspendLayout()
-        Me.gboDocumerntType.SuspendLayout()
+        Me.gboDocumentType.SuspendLayout()
         Me.gboMandant.SuspendLayout()
         Me.gboBank.SuspendLayout()
         Me.gboPaymentType.SuspendLayout()
@@ -363,16 +363,16 @@ Partial Class frmCheckWorksheet
         Me.rdbZugferd.TabStop = True
         Me.rdbZugferd.Text = "ZUGFeRD"
         Me.rdbZugferd.UseVisualStyleBackColor = True
-        'gboDocumerntType
-        Me.gboDocumerntType.Controls.Add(Me.rdbCreditorNote)
-        Me.gboDocumerntType.Controls.Add(Me.rdbInvoice)
-        Me.gboDocumerntType.ForeColor = System.Drawing.SystemColors.HotTrack
-        Me.gboDocumerntType.Location = New System.Drawing.Point(521, 75)
-        Me.gboDocumerntType.Name = "gboDocumerntType"
-        Me.gboDocumerntType.Size = New System.Drawing.Size(237, 56)
-        Me.gboDocumerntType.TabIndex = 4
-        Me.gboDocumerntType.TabStop = False
-        Me.gboDocumerntType.Text = "Belegart"
+        'gboDocumentType
+        Me.gboDocumentType.Controls.Add(Me.rdbCreditorNote)
+        Me.gboDocumentType.Controls.Add(Me.rdbInvoice)
+        Me.gboDocumentType.ForeColor = System.Drawing.SystemColors.HotTrack
+        Me.gboDocumentType.Location = New System.Drawing.Point(521, 75)
+        Me.gboDocumentType.Name = "gboDocumentType"
+        Me.gboDocumentType.Size = New System.Drawing.Size(237, 56)
+        Me.gboDocumentType.TabIndex = 4
+        Me.gboDocumentType.TabStop = False
+        Me.gboDocumentType.Text = "Belegart"
         'rdbCreditorNote
         Me.rdbCreditorNote.AutoSize = True
         Me.rdbCreditorNote.ForeColor = System.Drawing.SystemColors.WindowText
@@ -1079,7 +1079,7 @@ Partial Class frmCheckWorksheet
         Me.tpInvoiceHeader.Controls.Add(Me.tboInvoicePaymentReferenceAddress)
         Me.tpInvoiceHeader.Controls.Add(Me.btnRangeInvoicePaymentReference)
         Me.tpInvoiceHeader.Controls.Add(Me.tboInvoicePaymentReference)
-        Me.tpInvoiceHeader.Controls.Add(Me.lbInvoicePaymentReference)
+        Me.tpInvoiceHeader.Controls.Add(Me.lblInvoicePaymentReference)
         Me.tpInvoiceHeader.Controls.Add(Me.tboInvoiceOrderNumberAddress)
         Me.tpInvoiceHeader.Controls.Add(Me.btnRangeInvoiceOrderNumber)
         Me.tpInvoiceHeader.Controls.Add(Me.tboInvoiceOrderNumber)
@@ -1319,14 +1319,14 @@ Partial Class frmCheckWorksheet
         Me.tboInvoicePaymentReference.Name = "tboInvoicePaymentReference"
         Me.tboInvoicePaymentReference.Size = New System.Drawing.Size(198, 22)
         Me.tboInvoicePaymentReference.TabIndex = 52
-        'lbInvoicePaymentReference
-        Me.lbInvoicePaymentReference.AutoSize = True
-        Me.lbInvoicePaymentReference.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.lbInvoicePaymentReference.Location = New System.Drawing.Point(12, 115)
-        Me.lbInvoicePaymentReference.Name = "lbInvoicePaymentReference"
-        Me.lbInvoicePaymentReference.Size = New System.Drawing.Size(126, 16)
-        Me.lbInvoicePaymentReference.TabIndex = 51
-        Me.lbInvoicePaymentReference.Text = "Verwendungszweck"
+        'lblInvoicePaymentReference
+        Me.lblInvoicePaymentReference.AutoSize = True
+        Me.lblInvoicePaymentReference.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.lblInvoicePaymentReference.Location = New System.Drawing.Point(12, 115)
+        Me.lblInvoicePaymentReference.Name = "lblInvoicePaymentReference"
+        Me.lblInvoicePaymentReference.Size = New System.Drawing.Size(126, 16)
+        Me.lblInvoicePaymentReference.TabIndex = 51
+        Me.lblInvoicePaymentReference.Text = "Verwendungszweck"
         'tboInvoiceOrderNumberAddress
         Me.tboInvoiceOrderNumberAddress.Location = New System.Drawing.Point(386, 87)
         Me.tboInvoiceOrderNumberAddress.Name = "tboInvoiceOrderNumberAddress"
@@ -1909,11 +1909,11 @@ Partial Class frmCheckWorksheet
         Me.gboTotalWorksheetValues.Controls.Add(Me.tboInvoiceTotalValueAddress)
         Me.gboTotalWorksheetValues.Controls.Add(Me.btnRangeInvoiceTotalValue)
         Me.gboTotalWorksheetValues.Controls.Add(Me.tboInvoiceTotalValue)
-        Me.gboTotalWorksheetValues.Controls.Add(Me.InvoiceTotalValue)
+        Me.gboTotalWorksheetValues.Controls.Add(Me.lblInvoiceTotalValue)
         Me.gboTotalWorksheetValues.Controls.Add(Me.tboInvoiceTaxValueAddress)
         Me.gboTotalWorksheetValues.Controls.Add(Me.btnRangeInvoiceVatValue)
         Me.gboTotalWorksheetValues.Controls.Add(Me.tboInvoiceTaxValue)
-        Me.gboTotalWorksheetValues.Controls.Add(Me.InvoiceTaxValue)
+        Me.gboTotalWorksheetValues.Controls.Add(Me.lblInvoiceTaxValue)
         Me.gboTotalWorksheetValues.Controls.Add(Me.tboInvoiceNetValueAddress)
         Me.gboTotalWorksheetValues.Controls.Add(Me.btnRangeInvoiceNetValue)
         Me.gboTotalWorksheetValues.Controls.Add(Me.tboInvoiceNetValue)
@@ -1960,14 +1960,14 @@ Partial Class frmCheckWorksheet
         Me.tboInvoiceTotalValue.Size = New System.Drawing.Size(124, 22)
         Me.tboInvoiceTotalValue.TabIndex = 110
         Me.tboInvoiceTotalValue.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
-        'InvoiceTotalValue
-        Me.InvoiceTotalValue.AutoSize = True
-        Me.InvoiceTotalValue.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.InvoiceTotalValue.Location = New System.Drawing.Point(9, 110)
-        Me.InvoiceTotalValue.Name = "InvoiceTotalValue"
-        Me.InvoiceTotalValue.Size = New System.Drawing.Size(80, 16)
-        Me.InvoiceTotalValue.TabIndex = 109
-        Me.InvoiceTotalValue.Text = _cBruttobetrag
+        'lblInvoiceTotalValue
+        Me.lblInvoiceTotalValue.AutoSize = True
+        Me.lblInvoiceTotalValue.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.lblInvoiceTotalValue.Location = New System.Drawing.Point(9, 110)
+        Me.lblInvoiceTotalValue.Name = "lblInvoiceTotalValue"
+        Me.lblInvoiceTotalValue.Size = New System.Drawing.Size(80, 16)
+        Me.lblInvoiceTotalValue.TabIndex = 109
+        Me.lblInvoiceTotalValue.Text = _cBruttobetrag
         'tboInvoiceTaxValueAddress
         Me.tboInvoiceTaxValueAddress.Location = New System.Drawing.Point(237, 82)
         Me.tboInvoiceTaxValueAddress.Name = "tboInvoiceTaxValueAddress"
@@ -1987,14 +1987,14 @@ Partial Class frmCheckWorksheet
         Me.tboInvoiceTaxValue.Size = New System.Drawing.Size(124, 22)
         Me.tboInvoiceTaxValue.TabIndex = 106
         Me.tboInvoiceTaxValue.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
-        'InvoiceTaxValue
-        Me.InvoiceTaxValue.AutoSize = True
-        Me.InvoiceTaxValue.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.InvoiceTaxValue.Location = New System.Drawing.Point(9, 82)
-        Me.InvoiceTaxValue.Name = "InvoiceTaxValue"
-        Me.InvoiceTaxValue.Size = New System.Drawing.Size(86, 16)
-        Me.InvoiceTaxValue.TabIndex = 105
-        Me.InvoiceTaxValue.Text = "MwSt.-Betrag"
+        'lblInvoiceTaxValue
+        Me.lblInvoiceTaxValue.AutoSize = True
+        Me.lblInvoiceTaxValue.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.lblInvoiceTaxValue.Location = New System.Drawing.Point(9, 82)
+        Me.lblInvoiceTaxValue.Name = "lblInvoiceTaxValue"
+        Me.lblInvoiceTaxValue.Size = New System.Drawing.Size(86, 16)
+        Me.lblInvoiceTaxValue.TabIndex = 105
+        Me.lblInvoiceTaxValue.Text = "MwSt.-Betrag"
         'tboInvoiceNetValueAddress
         Me.tboInvoiceNetValueAddress.Location = New System.Drawing.Point(237, 54)
         Me.tboInvoiceNetValueAddress.Name = "tboInvoiceNetValueAddress"
@@ -2686,7 +2686,7 @@ Partial Class frmCheckWorksheet
         Me.Controls.Add(Me.gboPaymentType)
         Me.Controls.Add(Me.gboBank)
         Me.Controls.Add(Me.gboMandant)
-        Me.Controls.Add(Me.gboDocumerntType)
+        Me.Controls.Add(Me.gboDocumentType)
         Me.Controls.Add(Me.gboFormatInvoice)
         Me.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Margin = New System.Windows.Forms.Padding(4)
@@ -2697,8 +2697,8 @@ Partial Class frmCheckWorksheet
         Me.Text = "Rechnungsdaten prüfen"
         Me.gboFormatInvoice.ResumeLayout(False)
         Me.gboFormatInvoice.PerformLayout()
-        Me.gboDocumerntType.ResumeLayout(False)
-        Me.gboDocumerntType.PerformLayout()
+        Me.gboDocumentType.ResumeLayout(False)
+        Me.gboDocumentType.PerformLayout()
         Me.gboMandant.ResumeLayout(False)
         Me.gboBank.ResumeLayout(False)
         Me.gboPaymentType.ResumeLayout(False)
@@ -2751,7 +2751,7 @@ Partial Class frmCheckWorksheet
     Friend WithEvents gboFormatInvoice As GroupBox
     Friend WithEvents rdbXrechnung As RadioButton
     Friend WithEvents rdbZugferd As RadioButton
-    Friend WithEvents gboDocumerntType As GroupBox
+    Friend WithEvents gboDocumentType As GroupBox
     Friend WithEvents rdbCreditorNote As RadioButton
     Friend WithEvents rdbInvoice As RadioButton
     Friend WithEvents gboMandant As GroupBox
@@ -2803,7 +2803,7 @@ Partial Class frmCheckWorksheet
     Friend WithEvents tboInvoicePaymentReferenceAddress As TextBox
     Friend WithEvents btnRangeInvoicePaymentReference As Button
     Friend WithEvents tboInvoicePaymentReference As TextBox
-    Friend WithEvents lbInvoicePaymentReference As Label
+    Friend WithEvents lblInvoicePaymentReference As Label
     Friend WithEvents tboInvoiceOrderNumberAddress As TextBox
     Friend WithEvents btnRangeInvoiceOrderNumber As Button
     Friend WithEvents tboInvoiceOrderNumber As TextBox
@@ -2873,11 +2873,11 @@ Partial Class frmCheckWorksheet
     Friend WithEvents tboInvoiceTotalValueAddress As TextBox
     Friend WithEvents btnRangeInvoiceTotalValue As Button
     Friend WithEvents tboInvoiceTotalValue As TextBox
-    Friend WithEvents InvoiceTotalValue As Label
+    Friend WithEvents lblInvoiceTotalValue As Label
     Friend WithEvents tboInvoiceTaxValueAddress As TextBox
     Friend WithEvents btnRangeInvoiceVatValue As Button
     Friend WithEvents tboInvoiceTaxValue As TextBox
-    Friend WithEvents InvoiceTaxValue As Label
+    Friend WithEvents lblInvoiceTaxValue As Label
     Friend WithEvents tboInvoiceNetValueAddress As TextBox
     Friend WithEvents btnRangeInvoiceNetValue As Button
     Friend WithEvents tboInvoiceNetValue As TextBox

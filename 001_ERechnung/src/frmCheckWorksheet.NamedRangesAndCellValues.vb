@@ -83,7 +83,7 @@ Partial Public Class frmCheckWorksheet
     ''' one ended. A Nothing block throws at GetLength. The catch shows the message, and any blocks
     ''' written before it stay on the sheet.
     ''' </summary>
-    Private Sub CreateWorksheet(ValuesDatei, ValuesClient, ValuesRecipient, ValuesInvoiceHeader)
+    Private Sub CreateWorksheet(ValuesDocument, ValuesClient, ValuesRecipient, ValuesInvoiceHeader)
 
         Dim RowStart As Integer = 1
         Try
@@ -91,19 +91,19 @@ Partial Public Class frmCheckWorksheet
             ws.AddWorksheet($"{_ActiveSheetName}_ZugFerd")
             ws.WriteCaptions(New List(Of String) From {"Kategorie", "Eigenschaft", "Wert"})
 
-            ' Row 1 holds the captions, so data starts at row 2. Example: a three-row ValuesDatei
+            ' Row 1 holds the captions, so data starts at row 2. Example: a three-row ValuesDocument
             ' fills rows 2 to 4, and ValuesClient starts at row 5.
             RowStart += 1
-            ws.WriteValues2(ValuesDatei, RowStart, 1, ValuesDatei.GetLength(0), ValuesDatei.GetLength(1))
-            RowStart += ValuesDatei.GetLength(0)
+            ws.WriteValuesAtRowColumn(ValuesDocument, RowStart, 1, ValuesDocument.GetLength(0), ValuesDocument.GetLength(1))
+            RowStart += ValuesDocument.GetLength(0)
 
-            ws.WriteValues2(ValuesClient, RowStart, 1, ValuesClient.GetLength(0), ValuesClient.GetLength(1))
+            ws.WriteValuesAtRowColumn(ValuesClient, RowStart, 1, ValuesClient.GetLength(0), ValuesClient.GetLength(1))
             RowStart += ValuesClient.GetLength(0)
 
-            ws.WriteValues2(ValuesRecipient, RowStart, 1, ValuesRecipient.GetLength(0), ValuesRecipient.GetLength(1))
+            ws.WriteValuesAtRowColumn(ValuesRecipient, RowStart, 1, ValuesRecipient.GetLength(0), ValuesRecipient.GetLength(1))
             RowStart += ValuesRecipient.GetLength(0)
 
-            ws.WriteValues2(ValuesInvoiceHeader, RowStart, 1, ValuesInvoiceHeader.GetLength(0), ValuesInvoiceHeader.GetLength(1))
+            ws.WriteValuesAtRowColumn(ValuesInvoiceHeader, RowStart, 1, ValuesInvoiceHeader.GetLength(0), ValuesInvoiceHeader.GetLength(1))
             RowStart += ValuesInvoiceHeader.GetLength(0)
 
             ws.FormatCaptionsBold()
