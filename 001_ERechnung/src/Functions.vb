@@ -404,7 +404,6 @@ Public Class Functions
 
     Friend Shared Function GetIndexOfValueInArray(Captions As Object, Caption As String) As Integer
         Dim CountElements As Integer
-        Dim Index As Integer
 
         GetIndexOfValueInArray = -1
         If Captions IsNot Nothing Then

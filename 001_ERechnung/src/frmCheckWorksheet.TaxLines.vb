@@ -154,7 +154,6 @@ Partial Public Class frmCheckWorksheet
     Private Sub SetControlValuesInvoicePositionCheck(ByVal taxValues As List(Of TaxValueModel), ByVal InvoiceHeaderData As ZugferdInvoiceHeaderDataModel)
         Dim TaxValueTotal As Decimal
         Dim ActualTaxValue As Decimal
-        Dim PreviousTaxValue As Decimal
         Dim TotalValueTotal As Decimal
         Dim NetValueTotal As Decimal
         ' The layout is picked from the list's count, so an empty rate box dropped by
